@@ -1,0 +1,53 @@
+Partial Class frmEditOneSchedule
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents vsIndexTab1 As C1.Win.C1Command.C1DockingTab
+    Friend WithEvents C1DockingTabPage1 As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents C1DockingTabPage2 As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label2 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtApptOccurrences As C1.Win.C1Input.C1TextBox
+    Friend WithEvents optApptEndAfter As System.Windows.Forms.RadioButton
+    Friend WithEvents optApptEndDate As System.Windows.Forms.RadioButton
+    Friend WithEvents optApptNoEndDate As System.Windows.Forms.RadioButton
+    Friend WithEvents DTPicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Friend WithEvents TabInterval As C1.Win.C1Command.C1DockingTab
+    Friend WithEvents TabPageDaily As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents optDailyWeekday As System.Windows.Forms.RadioButton
+    Friend WithEvents chkRepeatDaily As CheckBox
+    Friend WithEvents lblDailyDay As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtDailyOccurrence As C1.Win.C1Input.C1TextBox
+    Friend WithEvents optDailyDay As RadioButton
+    Friend WithEvents TabPageWeekly As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblWeeklyEvery As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents chkRepeatWeekly As CheckBox
+    Friend WithEvents chkWeekWednesday As CheckBox
+    Friend WithEvents chkWeekThursday As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekMonday As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekFriday As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekTuesday As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekSunday As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWeekSaturday As System.Windows.Forms.CheckBox
+    Friend WithEvents lblWeeklyWeeksOn As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtWeekOccurrence As C1.Win.C1Input.C1TextBox
+    Friend WithEvents TabPageMonthly As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblMonthlyDays As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtMonthlyAdjustment As C1.Win.C1Input.C1TextBox
+    Friend WithEvents lblMonthlyPlusMinus As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents cboMonthDay As System.Windows.Forms.ComboBox
+    Friend WithEvents cboMonthWeekday As System.Windows.Forms.ComboBox
+    Friend WithEvents cboMonthWeekdayOccurrence As System.Windows.Forms.ComboBox
+    Friend WithEvents lblMonthlyRegen2 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtMonthOccurrence As C1.Win.C1Input.C1TextBox
+    Friend WithEvents lblMonthlyRegen As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents Label10 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents optMonthDay As RadioButton
+    Friend WithEvents Label11 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents optMonthWeekday As RadioButton
+    Friend WithEvents chkRepeatMonthly As CheckBox
+    Friend WithEvents TabPageYearly As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblYearlyDays As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtYearlyAdjustment As C1.Win.C1Input.C1TextBox
+    Friend WithEvents lblYearlyPlusMinus As C1.Win.C1SuperTooltip.C1SuperLabel
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmEditOneSchedule
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cboYearDayMonth As System.Windows.Forms.ComboBox
+    Friend WithEvents cboYearWeekday As System.Windows.Forms.ComboBox
+    Friend WithEvents cboYearDayOccurrence As System.Windows.Forms.ComboBox
+    Friend WithEvents cboYearDateMonth As System.Windows.Forms.ComboBox
+    Friend WithEvents cboYearDate As System.Windows.Forms.ComboBox
+    Friend WithEvents Label13 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents Label12 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents optYearDay As System.Windows.Forms.RadioButton
+    Friend WithEvents optYearDate As System.Windows.Forms.RadioButton
+    Friend WithEvents chkRepeatYearly As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPageHourly As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblHourlyEmailOccursEvery As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents lblHourlyHours As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents txtHourlyOccurrence As C1.Win.C1Input.C1TextBox
+    Friend WithEvents chkRepeatHourly As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPageRandom As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblRandomInstructions As C1.Win.C1SuperTooltip.C1SuperLabel
+    Private WithEvents lblRandomDates As System.Windows.Forms.Label
+    Private WithEvents txtRandomDates As System.Windows.Forms.TextBox
+    Private WithEvents cmdRandomAddDate As System.Windows.Forms.Button
+    Private WithEvents dtpRandomTime As System.Windows.Forms.DateTimePicker
+    Private WithEvents lblRandomlyNewTime As System.Windows.Forms.Label
+    Private WithEvents dtpRandomDate As System.Windows.Forms.DateTimePicker
+    Private WithEvents lblRandomlyNewDate As System.Windows.Forms.Label
+    Friend WithEvents chkRepeatRandom As System.Windows.Forms.CheckBox
+    Friend WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Friend WithEvents DTPicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label1 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents DTPicker3 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents Frame5 As System.Windows.Forms.GroupBox
+    Friend WithEvents C1SuperLabel2 As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents cmdChooseExistingTemplate As C1.Win.C1Input.C1Button
+    Friend WithEvents lblEditing As C1.Win.C1SuperTooltip.C1SuperLabel
+    Friend WithEvents cmdCreateTemplate As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdCancel As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdOk As C1.Win.C1Input.C1Button
+    Friend WithEvents chkDeleteWanted As System.Windows.Forms.CheckBox
+    Friend WithEvents chkOnlySendIfExists As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdChooseFolder As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdChooseFiles As C1.Win.C1Input.C1Button
+    Friend WithEvents txtSendFolder As C1.Win.C1Input.C1TextBox
+    Friend WithEvents chkDisplayBeforeSending As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSendFolder As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSendFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+End Class
