@@ -12,10 +12,6 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Friend Class frmEditOneSchedule
     Inherits System.Windows.Forms.Form
 
-	Private Declare Function GetActiveWindow Lib "user32" () As Integer
-
-	Public Property ScheduledEmail As RecurringEmailProShared.CScheduledEmail
-
         ''' <summary>
         ''' Exports the grid as it stands: a header row of column captions, then one line per data
         ''' row, joined with commas.
@@ -243,11 +239,9 @@ LogError:
 		Private Sub cmdDataSaveFolder_Click(sender As Object, e As EventArgs) Handles cmdDataSaveFolder.Click
 			On Error GoTo LogError
 			Dim stSaveFolder As String
-			Dim hwnd As Integer
 			stSaveFolder = YSUtil_GetAppDataFolder()
 			WriteToLog("cmdSaveFolder", "SaveMRUFolder: " + stSaveFolder)
-			hwnd = GetActiveWindow()
-			Dim stWorkFolder As String = YSUtil_ChooseFolder_Display(hwnd, "Choose the folder where data for scheduled email" & vbCrLf & "should be saved:", True, stSaveFolder)
+			Dim stWorkFolder As String = YSUtil_ChooseFolder_Display(Me.Handle.ToInt32, "Choose the folder where data for scheduled email" & vbCrLf & "should be saved:", True, stSaveFolder)
 			' An empty result, such as a cancelled dialog, keeps the current folder.
 			If stWorkFolder <> "" Then
 				m_ScheduleFolder = YSUtil_FixPath(stWorkFolder)

@@ -34,6 +34,7 @@ Partial Friend Class frmEditOneSchedule
                     ' The form's working fields are filled from the email only through this
                     ' setter, so it must be assigned before those fields are read.
                     m_subject = .Name
+                    m_sendUsingAccount = .SendUsingAccount
                     m_DataFilePath = .DataFilePath
                     m_templateFilePath = .TemplateFilePath
                     m_sreFileList = .SendTheseFiles

@@ -316,7 +316,7 @@ ErrorHandler:
                     scheduledEmail.SendToIndividuallyDataPath = m_EditScheduledEmail.SendToIndividuallyDataPath
                     scheduledEmail.SendToIndividuallyDataDateTime = m_EditScheduledEmail.SendToIndividuallyDataDateTime
                     scheduledEmail.Subject = lblEditing.Text
-                    scheduledEmail.Name = m_EditScheduledEmail.Name
+                    scheduledEmail.Name = m_subject
                     lastLineNumber = 14
                     scheduledEmail.SeriesInfo = GetSeriesInfo()
                     ' An empty series string is taken as a failure in GetSeriesInfo. Leaving here
@@ -356,7 +356,7 @@ ErrorHandler:
                     scheduledEmail.DeleteFilesAfterSend = Me.chkDeleteWanted.Checked
                     lastLineNumber = 30
 
-                    scheduledEmail.SendUsingAccount = m_EditScheduledEmail.SendUsingAccount
+                    scheduledEmail.SendUsingAccount = m_sendUsingAccount
 
                     lastLineNumber = 32
 
@@ -442,7 +442,7 @@ ErrorHandler:
         Close()
     End Sub
 
-    Private Sub frmEditOneSchedule_FormClosed(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub frmEditOneSchedule_FormClosed(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         On Error GoTo ErrHandler
         If m_saving = False Then
             ' An enabled OK button is taken to mean there are unsaved changes.

@@ -16,7 +16,7 @@ Partial Friend Class frmEditOneSchedule
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub frmEditOneSchedule_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub frmEditOneSchedule_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error GoTo ErrorHandler
 
         Dim recurrVals As RecurrenceGenerator.RecurrenceValues
@@ -261,7 +261,7 @@ Partial Friend Class frmEditOneSchedule
         Else
             ' Without a schedule to edit, the form starts on an empty one, and the defaults above
             ' stay in place.
-            m_EditScheduledEmail = New CScheduledEmail
+            ScheduledEmail = New CScheduledEmail
         End If
 
         Call YSUtil_CenterForm(Me)

@@ -154,7 +154,8 @@ Partial Class frmEditOneSchedule
                 ' Unlike the occurrence and weekday lists above, the month index is offset by one,
                 ' so the first month item maps to value 1.
                 Dim iTheMonth As YearlySpecificDatePartThree = CType(Me.cboYearDayMonth.SelectedIndex + 1, YearlySpecificDatePartThree)
-                Dim intAdjVal As Integer = CInt(Me.txtMonthlyAdjustment.Text)
+                Dim intAdjVal As Integer = CInt(Me.txtYearlyAdjustment.Text)
+                oYearlValues.AdjustmentValue = intAdjVal
                 oRecurrenceValues = oYearlValues.GetValues(iYearOccur, iYearDay, iTheMonth)
             End If
 

@@ -125,7 +125,7 @@ Partial Friend Class frmEditOneSchedule
     ''' Escape (character code 27) runs the same path as pressing Cancel, so anything added to
     ''' cmdCancel_Click also happens here.
     ''' </summary>
-    Private Sub frmEditOneSchedule_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub frmEditOneSchedule_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
 
         Dim KeyAscii As Short = CShort(Asc(eventArgs.KeyChar))
         If KeyAscii = 27 Then

@@ -102,7 +102,7 @@ Partial Friend Class frmEditOneSchedule
 
             Dim ooNamespace As Microsoft.Office.Interop.Outlook.NameSpace
             Dim ssRDOSession As Redemption.RDOSession
-            ooNamespace = m_engine.olApp.GetNamespace("MAPI")
+            ooNamespace = m_olApp.GetNamespace("MAPI")
             ssRDOSession = CreateObject("SSOutlook.SSRDOSession")
             ' The Redemption session reuses the MAPI session already opened by Outlook through
             ' MAPIOBJECT, rather than logging on separately.

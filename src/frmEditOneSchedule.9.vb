@@ -40,7 +40,7 @@ Partial Class frmEditOneSchedule
             DataGridData.EndEdit()  ' must commit the last edited cell
 
 
-            oApp = CType(m_engine.olApp, Microsoft.Office.Interop.Outlook._Application).GetNamespace("MAPI")
+            oApp = CType(m_olApp, Microsoft.Office.Interop.Outlook._Application).GetNamespace("MAPI")
 
 
             Dim yakkAddress As Object = CreateObject("SSOutlook.SSRDOSession")

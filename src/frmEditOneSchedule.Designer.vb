@@ -1683,6 +1683,7 @@ Partial Class frmEditOneSchedule
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "frmEditOneSchedule"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.KeyPreview = True
         Me.Text = "Configure a Recurring Email"
         CType(Me.vsIndexTab1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.vsIndexTab1.ResumeLayout(False)
