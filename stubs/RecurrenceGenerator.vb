@@ -144,7 +144,7 @@ Namespace RecurrenceGenerator
         Public Property SpecificDateMonthValue As Integer
         Public Property YearlySpecificDatePartOne As YearlySpecificDatePartOne
         Public Property YearlySpecificDatePartTwo As YearlySpecificDatePartTwo
-        Public Property YearlySpecificDatePartThree As YearlySpecificDatePartThree
+        Public Property YearlySpecificDatePartThree As YearlySpecificDatePartThree = YearlySpecificDatePartThree.January
         Public Property HourlyRegenType As HourlyRegenType
         Public Property HourlyRegenEveryXHours As Integer
         Public Property RandomRegenType As RandomRegenType

@@ -152,6 +152,25 @@ Friend Module Ui
         Return Directory.GetFiles(SentFolder).OrderBy(Function(f) f).Select(Function(f) File.ReadAllText(f)).ToArray()
     End Function
 
+    ''' <summary>
+    ''' Adds a schedule with the page's Add: a new template with this subject and recipient, the
+    ''' pattern and options that setup sets (every day when none), then OK. Returns the messages shown.
+    ''' </summary>
+    Public Function AddSchedule(page As UC1, subject As String, Optional setup As Action(Of frmEditOneSchedule) = Nothing, Optional answers As Action(Of Form)() = Nothing) As List(Of String)
+        SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowInstructions", "1")
+        Click(page.cmdEmailAdd)
+        Dim ed As frmEditOneSchedule = Editor()
+        Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", subject))
+        If setup Is Nothing Then ed.chkRepeatDaily.Checked = True Else setup(ed)
+        Return Click(ed.cmdOk, If(answers, {}))
+    End Function
+
+    ''' <summary>Selects the grid's data row (1 is the first).</summary>
+    Public Sub SelectRow(page As UC1, row As Integer)
+        Dim grid As DataGridView = page.grdScheduledEmail
+        grid.CurrentCell = grid.Rows(row - 1).Cells(1)
+    End Sub
+
     ''' <summary>The stored schedules.</summary>
     Public Function Stored() As List(Of RecurringEmailPro.RecurringEmailProShared.CScheduledEmail)
         Dim schedules As New RecurringEmailPro.RecurringEmailProShared.CScheduledEmails
