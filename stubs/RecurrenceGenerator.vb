@@ -157,10 +157,12 @@ Namespace RecurrenceGenerator
 
         Friend Sub New(info As RecurrenceInfo)
             m_info = info
-            ' A series with no end is listed through a year from now; the next occurrence is found
-            ' wherever it falls by RecurrenceHelper.GetNextDateIfNotExpired.
+            ' A series with no end is listed through a year from now (or from its start); the next
+            ' occurrence is found wherever it falls by RecurrenceHelper.GetNextDateIfNotExpired. A
+            ' list of random dates is listed whole.
+            Dim endless As Boolean = info.EndDateType = EndDateType.NoEndDate AndAlso info.RecurrenceType <> RecurrenceType.RandomRegeneration
             Dim horizon As Date = If(info.StartDate > Now, info.StartDate, Now).AddYears(1)
-            Values = Occurrences(info).TakeWhile(Function(d) info.EndDateType <> EndDateType.NoEndDate OrElse d <= horizon).ToList()
+            Values = Occurrences(info).TakeWhile(Function(d) Not endless OrElse d <= horizon).ToList()
         End Sub
 
         Public ReadOnly Property Values As List(Of Date)

@@ -68,13 +68,18 @@ Friend Module Ui
     End Function
 
     ''' <summary>Clicks the control (a button on a hidden tab page too), answering the windows it opens.</summary>
-    Public Function Click(control As Control, ParamArray answers As Action(Of Form)()) As List(Of String)
-        Return Answering(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {EventArgs.Empty}), answers)
+    Public Function Click(control As Object, ParamArray answers As Action(Of Form)()) As List(Of String)
+        Return Answering(Sub() Invoke(control, "OnClick", EventArgs.Empty), answers)
     End Function
 
     ''' <summary>Calls a private handler or method of a screen.</summary>
     Public Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
-        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(target, args)
+    End Function
+
+    ''' <summary>A private control of a screen.</summary>
+    Public Function Part(target As Object, name As String) As Object
+        Return target.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(target)
     End Function
 
     ''' <summary>The open schedule editor.</summary>
