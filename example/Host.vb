@@ -26,6 +26,11 @@ Public Class HostWindow
         m_page = CreateObject("UC1_NET.UC1")
         Controls.Add(CType(m_page, Control))
         Controls.AddRange({cmdApply, chkEnabled, lblStatus})
+    End Sub
+
+    ''' <summary>The page is handed its host once it is on screen, with its language strings loaded.</summary>
+    Protected Overrides Sub OnShown(e As EventArgs)
+        MyBase.OnShown(e)
         m_page.SetHost(Me)
     End Sub
 

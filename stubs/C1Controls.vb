@@ -287,14 +287,8 @@ Namespace C1.Win.C1FlexGrid
                 m_grid = grid
             End Sub
 
+            ''' <summary>Kept only: rows keep the height that shows their text.</summary>
             Public Property DefaultSize As Integer
-                Get
-                    Return m_grid.RowTemplate.Height
-                End Get
-                Set(value As Integer)
-                    m_grid.RowTemplate.Height = value
-                End Set
-            End Property
 
             ''' <summary>Only the header row is fixed.</summary>
             Public Property Fixed As Integer = 1

@@ -139,6 +139,23 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ImportData_ReadsASpreadsheetAndSaveWritesTheSpreadsheetBack()
+        File.WriteAllText(AppData & "people.csv", "Name,Email" & vbCrLf & "Ann,ann@example.com" & vbCrLf)
+        Call New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(AppData & "people.csv").Worksheets(1).SaveAs(AppData & "people.xls", Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel8)
+        SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowInstructions", "1")
+        Dim ed As frmEditOneSchedule = NewEditor()
+        Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", "Sheet"))
+        ed.txtDataFileLoadFilePath.Text = AppData & "people.xls"
+        Click(ed.cmdImportData)
+        Dim table As DataTable = CType(ed.BindingSource1.DataSource, DataTable)
+        Assert.Equal("ann@example.com", table.Rows.Cast(Of DataRow).Single()("Email"))
+        table.Rows(0)("Email") = "ann@new.example.com"
+        Click(ed.BindingNavigatorSaveItem)
+        Dim saved As String = GlobalShared.ConvertExcelToCSV(ScheduleFolder("Create Template Temp") & "Create Template Temp.xls")
+        Assert.Contains("ann@new.example.com", File.ReadAllText(saved))
+    End Sub
+
+    <Fact>
     Public Sub ImportContacts_TakesThePickedPeopleIntoTheDataFiles()
         File.AppendAllText(Path.Combine(Outlook.OutlookData.DataFolder(), "contacts.csv"),
                            "Ann Smith,ann@example.com,Ann,Smith,Manager,Acme" & vbCrLf & "Bob Jones,bob@example.com,Bob,Jones,," & vbCrLf)

@@ -138,7 +138,12 @@ Public Class PageTests
     <Fact>
     Public Sub BackupReminder_AsksWhenThereIsNoBackupYetAndBacksUpOnYes()
         AddSchedule(OpenPage(), "Weekly")
-        OpenPage(answers:={Press(DialogResult.Yes), Press(DialogResult.OK)})
+        Dim asked As String = Nothing
+        OpenPage(answers:={Sub(f)
+                               asked = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
+                               f.DialogResult = DialogResult.Yes
+                           End Sub, Press(DialogResult.OK)})
+        Assert.Equal("It has been a while since your recurring emails were backed up. Back them up now?", asked)
         Assert.True(File.Exists(AppData & "ScheduledEmailsProBackup.zip"))
     End Sub
 

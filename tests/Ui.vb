@@ -55,14 +55,14 @@ Friend Module Ui
         RecurringEmailPro.RecurringEmailProShared.GlobalShared.m_DataTable = Nothing
     End Sub
 
-    ''' <summary>Creates the page as the host does, hands it the host and shows it in a window.</summary>
+    ''' <summary>Creates the page as the host does, shows it in a window and hands it the host.</summary>
     Public Function OpenPage(Optional host As TestHost = Nothing, Optional answers As Action(Of Form)() = Nothing) As UC1
         Dim page As UC1 = CreateObject("UC1_NET.UC1")
         Answering(Sub()
-                      page.SetHost(If(host, New TestHost))
                       Dim window As New Form With {.ClientSize = New Size(480, 400)}
                       window.Controls.Add(page)
                       window.Show()
+                      page.SetHost(If(host, New TestHost))
                   End Sub, If(answers, {}))
         Return page
     End Function
