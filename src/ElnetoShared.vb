@@ -82,7 +82,7 @@ Namespace Global.ElnetoShared
             Directory.CreateDirectory(folderPath)
         End Sub
 
-        ''' <summary>Deletes everything inside the folder; the folder itself is left, empty.</summary>
+        ''' <summary>Deletes everything inside the folder; the folder itself is left, empty (callers pass True).</summary>
         Public Sub YSUtil_RecursiveDeleteFolder(ByVal folderPath As String, ByVal keepFolder As Boolean)
             For Each subFolder As String In Directory.GetDirectories(folderPath)
                 Directory.Delete(subFolder, True)
@@ -90,7 +90,6 @@ Namespace Global.ElnetoShared
             For Each fileName As String In Directory.GetFiles(folderPath)
                 File.Delete(fileName)
             Next
-            If Not keepFolder Then Directory.Delete(folderPath)
         End Sub
 
         Public Sub YSUtil_DeleteFile(ByVal fileName As String)

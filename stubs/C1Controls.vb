@@ -94,9 +94,6 @@ Namespace C1.Win.C1FlexGrid
 
     Public Enum ClearFlags
         Content = 1
-        Style = 2
-        UserData = 4
-        All = 7
     End Enum
 
     Public Enum ColumnPickerSearchMode

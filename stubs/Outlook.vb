@@ -12,9 +12,6 @@ Namespace Microsoft.Office.Interop.Outlook
     End Enum
 
     Public Enum OlSaveAsType
-        olTXT = 0
-        olTemplate = 2
-        olMSG = 3
         olMSGUnicode = 9
     End Enum
 
@@ -119,11 +116,6 @@ Namespace Microsoft.Office.Interop.Outlook
                 Return Names().Length
             End Get
         End Property
-
-        Public Function Add(name As String) As Object
-            m_item.To = If(m_item.To = "", name, m_item.To & "; " & name)
-            Return name
-        End Function
 
         ''' <summary>True when every recipient is an email address or a contact's display name.</summary>
         Public Function ResolveAll() As Boolean

@@ -7,10 +7,7 @@ Imports Microsoft.Office.Interop.Outlook
 Namespace Redemption
 
     Public Enum rdoMailRecipientType
-        olOriginator = 0
         olTo = 1
-        olCC = 2
-        olBCC = 3
     End Enum
 
     Public Enum rdoDefaultSelectNamesDisplayMode

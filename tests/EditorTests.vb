@@ -142,9 +142,7 @@ Public Class EditorTests
     Public Sub ImportData_ReadsASpreadsheetAndSaveWritesTheSpreadsheetBack()
         File.WriteAllText(AppData & "people.csv", "Name,Email" & vbCrLf & "Ann,ann@example.com" & vbCrLf)
         Call New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(AppData & "people.csv").Worksheets(1).SaveAs(AppData & "people.xls", Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel8)
-        SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowInstructions", "1")
-        Dim ed As frmEditOneSchedule = NewEditor()
-        Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", "Sheet"))
+        Dim ed As frmEditOneSchedule = EditorWithTemplate(m_page, "Sheet")
         ed.txtDataFileLoadFilePath.Text = AppData & "people.xls"
         Click(ed.cmdImportData)
         Dim table As DataTable = CType(ed.BindingSource1.DataSource, DataTable)
@@ -159,9 +157,7 @@ Public Class EditorTests
     Public Sub ImportContacts_TakesThePickedPeopleIntoTheDataFiles()
         File.AppendAllText(Path.Combine(Outlook.OutlookData.DataFolder(), "contacts.csv"),
                            "Ann Smith,ann@example.com,Ann,Smith,Manager,Acme" & vbCrLf & "Bob Jones,bob@example.com,Bob,Jones,," & vbCrLf)
-        SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowInstructions", "1")
-        Dim ed As frmEditOneSchedule = NewEditor()
-        Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", "Team"))
+        Dim ed As frmEditOneSchedule = EditorWithTemplate(m_page, "Team")
         Click(ed.cmdImportContacts, Sub(f)
                                         f.Controls.OfType(Of ListBox).Single().SetSelected(0, True)
                                         f.DialogResult = DialogResult.OK
@@ -175,9 +171,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub DataFolder_FollowsTheSubjectAndTheFolderButtonPicksAnother()
-        SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowInstructions", "1")
-        Dim ed As frmEditOneSchedule = NewEditor()
-        Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", "Q1: Sales"))
+        Dim ed As frmEditOneSchedule = EditorWithTemplate(m_page, "Q1: Sales")
         Assert.Equal(AppData & "Schedule Recurring Email Pro\Q1_ Sales", ed.txtDataDirectory.Text)
         Directory.CreateDirectory(AppData & "elsewhere")
         Click(ed.cmdDataSaveFolder, PickFolder(AppData & "elsewhere"))
@@ -186,14 +180,11 @@ Public Class EditorTests
 
     <Fact>
     Public Sub LeaveEditor_CancelOrEscapeAfterAChangeAsksToSave()
-        SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowInstructions", "1")
-        Dim ed As frmEditOneSchedule = NewEditor()
-        Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", "Dropped"))
+        Dim ed As frmEditOneSchedule = EditorWithTemplate(m_page, "Dropped")
         ed.chkRepeatDaily.Checked = True
         Assert.Equal({"Save changes?"}, Click(ed.cmdCancel, Press(DialogResult.No)))
         Assert.Empty(Stored())
-        ed = NewEditor()
-        Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", "Kept"))
+        ed = EditorWithTemplate(m_page, "Kept")
         ed.chkRepeatDaily.Checked = True
         Dim messages = Answering(Sub() Invoke(ed, "OnKeyPress", New KeyPressEventArgs(ChrW(27))), Press(DialogResult.Yes))
         Assert.Equal({"Save changes?"}, messages)

@@ -162,12 +162,18 @@ Friend Module Ui
     ''' pattern and options that setup sets (every day when none), then OK. Returns the messages shown.
     ''' </summary>
     Public Function AddSchedule(page As UC1, subject As String, Optional setup As Action(Of frmEditOneSchedule) = Nothing, Optional answers As Action(Of Form)() = Nothing) As List(Of String)
+        Dim ed As frmEditOneSchedule = EditorWithTemplate(page, subject)
+        If setup Is Nothing Then ed.chkRepeatDaily.Checked = True Else setup(ed)
+        Return Click(ed.cmdOk, If(answers, {}))
+    End Function
+
+    ''' <summary>Opens the editor with Add and makes a template with this subject (instructions not shown).</summary>
+    Public Function EditorWithTemplate(page As UC1, subject As String) As frmEditOneSchedule
         SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowInstructions", "1")
         Click(page.cmdEmailAdd)
         Dim ed As frmEditOneSchedule = Editor()
         Click(ed.cmdCreateTemplate, WriteMail("ann@example.com", subject))
-        If setup Is Nothing Then ed.chkRepeatDaily.Checked = True Else setup(ed)
-        Return Click(ed.cmdOk, If(answers, {}))
+        Return ed
     End Function
 
     ''' <summary>Selects the grid's data row (1 is the first).</summary>
