@@ -708,7 +708,7 @@ ErrHandler:
         '
         ' And rename the old zip file
         If My.Computer.FileSystem.FileExists(myZipFileName & ".ToBeDeleted") Then
-            My.Computer.FileSystem.RenameFile(myZipFileName & ".ToBeDeleted", myZipFileName)
+            My.Computer.FileSystem.RenameFile(myZipFileName & ".ToBeDeleted", Path.GetFileName(myZipFileName))
         End If
         Return re
     End Function

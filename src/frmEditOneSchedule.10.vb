@@ -242,9 +242,11 @@ LogError:
 			stSaveFolder = YSUtil_GetAppDataFolder()
 			WriteToLog("cmdSaveFolder", "SaveMRUFolder: " + stSaveFolder)
 			Dim stWorkFolder As String = YSUtil_ChooseFolder_Display(Me.Handle.ToInt32, "Choose the folder where data for scheduled email" & vbCrLf & "should be saved:", True, stSaveFolder)
-			' An empty result, such as a cancelled dialog, keeps the current folder.
+			' An empty result, such as a cancelled dialog, keeps the current folder. The schedule's
+			' own folder is made in the chosen one, named after the subject as lblEditing_TextChanged
+			' names it; OK moves the files there.
 			If stWorkFolder <> "" Then
-				m_ScheduleFolder = YSUtil_FixPath(stWorkFolder)
+				txtDataDirectory.Text = YSUtil_FixPath(stWorkFolder) & YSUtil_MakeValidFileName(lblEditing.Text)
 			End If
 			Exit Sub
 LogError:

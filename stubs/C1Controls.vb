@@ -6,12 +6,10 @@ Imports System.ComponentModel
 Namespace C1.Win.C1Command
 
     Public Enum TabStyleEnum
-        [Default] = 0
         Office2007 = 4
     End Enum
 
     Public Enum VisualStyle
-        Custom = 0
         Office2010Blue = 5
     End Enum
 
@@ -37,10 +35,6 @@ Namespace C1.Win.C1Command
         Inherits TabPage
 
         Public Property CaptionText As String
-        Public Property TabsSpacing As Integer
-        Public Property TabStyle As TabStyleEnum
-        Public Property VisualStyle As VisualStyle
-        Public Property VisualStyleBase As VisualStyle
     End Class
 
 End Namespace
@@ -48,8 +42,6 @@ End Namespace
 Namespace C1.Win.C1Input
 
     Public Enum VisualStyle
-        Custom = 0
-        System = 1
         Office2007Blue = 2
     End Enum
 
@@ -102,32 +94,19 @@ Namespace C1.Win.C1FlexGrid
 
     Public Enum FocusRectEnum
         None = 0
-        Light = 1
     End Enum
 
     Public Enum SelectionModeEnum
-        [Default] = 0
         Cell = 1
-        CellRange = 2
         Row = 3
     End Enum
 
     Public Enum VisualStyle
-        Custom = 0
-        System = 1
         Office2007Blue = 2
     End Enum
 
     Public Class RowColEventArgs
         Inherits EventArgs
-
-        Public ReadOnly Row As Integer
-        Public ReadOnly Col As Integer
-
-        Public Sub New(row As Integer, col As Integer)
-            Me.Row = row
-            Me.Col = col
-        End Sub
     End Class
 
     Public Class ColumnPickerInfo
@@ -271,7 +250,7 @@ Namespace C1.Win.C1FlexGrid
             For c As Integer = 0 To Columns.Count - 1
                 If Columns(c).Width <> m_widthsAtMouseDown(c) Then
                     m_widthsAtMouseDown = Nothing
-                    RaiseEvent AfterResizeColumn(Me, New RowColEventArgs(-1, c))
+                    RaiseEvent AfterResizeColumn(Me, New RowColEventArgs())
                     Return
                 End If
             Next

@@ -57,8 +57,9 @@ Namespace C1.C1Zip
             End Get
         End Property
 
-        ''' <summary>Stores the file under its file name.</summary>
+        ''' <summary>Stores the file under its file name. A missing file adds nothing.</summary>
         Public Sub Add(fileName As String)
+            If Not File.Exists(fileName) Then Return
             m_archive.CreateEntryFromFile(fileName, Path.GetFileName(fileName))
         End Sub
 

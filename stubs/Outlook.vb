@@ -40,6 +40,13 @@ Namespace Microsoft.Office.Interop.Outlook
             End Using
             Return rows
         End Function
+
+        ''' <summary>True when every name is an email address or a contact's display name.</summary>
+        Friend Function Resolve(names As IEnumerable(Of String)) As Boolean
+            Dim contacts As List(Of String()) = ReadContacts()
+            Return names.All(Function(n) n Like "?*@?*.?*" AndAlso Not n.Contains(" ") OrElse
+                                 contacts.Any(Function(c) String.Equals(c(0), n, StringComparison.OrdinalIgnoreCase)))
+        End Function
     End Module
 
     Public Class _Application
@@ -86,12 +93,6 @@ Namespace Microsoft.Office.Interop.Outlook
     Public Class Attachments
         Friend ReadOnly Files As New List(Of String)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Files.Count
-            End Get
-        End Property
-
         Public Function Add(source As String) As Object
             If Not File.Exists(source) Then Throw New FileNotFoundException("Cannot find the file to attach.", source)
             Files.Add(Path.GetFullPath(source))
@@ -117,11 +118,8 @@ Namespace Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
-        ''' <summary>True when every recipient is an email address or a contact's display name.</summary>
         Public Function ResolveAll() As Boolean
-            Dim contacts As List(Of String()) = ReadContacts()
-            Return Names().All(Function(n) n Like "?*@?*.?*" AndAlso Not n.Contains(" ") OrElse
-                                   contacts.Any(Function(c) String.Equals(c(0), n, StringComparison.OrdinalIgnoreCase)))
+            Return Resolve(Names())
         End Function
     End Class
 

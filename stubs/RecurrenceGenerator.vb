@@ -377,12 +377,12 @@ Namespace RecurrenceGenerator
         End Function
 
         ''' <summary>
-        ''' The first occurrence at or after fromDate as short date and short time text, or "" when
-        ''' the series has ended.
+        ''' The first occurrence at or after fromDate as date and time text with its seconds, or ""
+        ''' when the series has ended.
         ''' </summary>
         Public Function GetNextDateIfNotExpired(fromDate As Date, seriesInfo As String) As String
             For Each occurrence As Date In Occurrences(GetFriendlySeriesInfo(seriesInfo))
-                If occurrence >= fromDate Then Return occurrence.ToShortDateString() & " " & occurrence.ToShortTimeString()
+                If occurrence >= fromDate Then Return occurrence.ToString()
             Next
             Return ""
         End Function

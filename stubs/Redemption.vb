@@ -126,7 +126,7 @@ Namespace Redemption
         End Function
 
         Public Function ResolveAll() As Boolean
-            Return True
+            Return Resolve(List.Select(Function(r) r.Name))
         End Function
     End Class
 

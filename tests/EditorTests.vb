@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports ElnetoShared
 Imports Microsoft.Office.Interop
 Imports RecurringEmailPro.RecurringEmailProShared
@@ -174,8 +173,14 @@ Public Class EditorTests
         Dim ed As frmEditOneSchedule = EditorWithTemplate(m_page, "Q1: Sales")
         Assert.Equal(AppData & "Schedule Recurring Email Pro\Q1_ Sales", ed.txtDataDirectory.Text)
         Directory.CreateDirectory(AppData & "elsewhere")
+        File.WriteAllText(AppData & "elsewhere\canary.txt", "mine")
         Click(ed.cmdDataSaveFolder, PickFolder(AppData & "elsewhere"))
-        Assert.Equal(AppData & "elsewhere\", GetType(frmEditOneSchedule).GetField("m_ScheduleFolder", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(ed))
+        ed.chkRepeatDaily.Checked = True
+        Click(ed.cmdOk)
+        Assert.Equal(AppData & "elsewhere\Q1_ Sales\Q1_ Sales.msg", Stored().Single().TemplateFilePath)
+        Assert.True(File.Exists(AppData & "elsewhere\Q1_ Sales\Q1_ Sales.msg"))
+        Assert.Equal("mine", File.ReadAllText(AppData & "elsewhere\canary.txt"))
+        Assert.Equal("Q1: Sales", GridRows(m_page).Single()(1))
     End Sub
 
     <Fact>

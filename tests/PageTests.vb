@@ -25,7 +25,7 @@ Public Class PageTests
         AddSchedule(page, "Weekly report", Sub(ed)
                                                 ed.chkRepeatDaily.Checked = True
                                                 ed.DTPicker3.Value = New Date(2031, 1, 2)
-                                                ed.DTPicker1.Value = New Date(2031, 1, 2, 9, 30, 0)
+                                                ed.DTPicker1.Value = New Date(2031, 1, 2, 9, 30, 15)
                                             End Sub)
         Dim folder As String = AppData & "Schedule Recurring Email Pro\Weekly report\"
         Dim schedule = Stored().Single()
@@ -33,7 +33,7 @@ Public Class PageTests
         Assert.Equal(folder & "Weekly report.msg", schedule.TemplateFilePath)
         Assert.True(File.Exists(schedule.TemplateFilePath))
         Assert.False(Directory.Exists(AppData & "Schedule Recurring Email Pro\Create Template Temp"))
-        Assert.Equal({CStr(schedule.ID), "Weekly report", "01/02/2031 09:30:00 AM"}, GridRows(page).Single())
+        Assert.Equal({CStr(schedule.ID), "Weekly report", "01/02/2031 09:30:15 AM"}, GridRows(page).Single())
         Assert.True(page.cmdEmailEdit.Enabled)
     End Sub
 

@@ -152,17 +152,17 @@ Public Class RulesTests
     End Sub
 
     <Fact>
-    Public Sub Csv_QuotedFieldsReadBackAsWritten()
-        Dim table As New DataTable("EmailsData")
-        table.Columns.Add("Name")
-        table.Columns.Add("Email")
-        table.Rows.Add("Smith, ""Ann""", "ann@example.com")
-        Using writer As New StreamWriter(AppData & "quoted.csv")
-            frmEditOneSchedule.WriteDataTable(table, writer, True)
-        End Using
-        Dim read As DataTable = GlobalShared.GetDataTabletFromCSVFile(AppData & "quoted.csv")
-        Assert.Equal({"Name", "Email"}, read.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray())
-        Assert.Equal({"Smith, ""Ann""", "ann@example.com"}, read.Rows(0).ItemArray)
+    Public Sub Backup_WithNothingStoredZipsAndAFailedOneKeepsTheOldZip()
+        Dim zipPath As String = AppData & "ScheduledEmailsProBackup.zip"
+        Assert.StartsWith("Your recurring emails were backed up to", Click(m_page.btnBackup, Press(DialogResult.OK)).Single())
+        Dim before As Byte() = File.ReadAllBytes(zipPath)
+        Dim folder As String = Path.GetFullPath(AppData & "Schedule Recurring Email Pro\Broken")
+        Directory.CreateDirectory(folder)
+        Process.Start("ln", "-s missing """ & Path.Combine(folder, "link.msg") & """").WaitForExit()
+        Dim messages = Click(m_page.btnBackup, Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK))
+        Assert.StartsWith("Error occurred at line 10.", messages(1))
+        Assert.Equal(before, File.ReadAllBytes(zipPath))
+        Assert.False(File.Exists(zipPath & ".ToBeDeleted"))
     End Sub
 
     <Fact>
