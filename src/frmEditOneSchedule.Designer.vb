@@ -1524,6 +1524,7 @@ Partial Class frmEditOneSchedule
         '
         Me.BindingNavigator.AddNewItem = Nothing
         Me.BindingNavigator.BackColor = System.Drawing.Color.FromArgb(CType(CType(234, Byte), Integer), CType(CType(241, Byte), Integer), CType(CType(250, Byte), Integer))
+        Me.BindingNavigator.BindingSource = Me.BindingSource1
         Me.BindingNavigator.CountItem = Me.BindingNavigatorCountItem
         Me.BindingNavigator.DeleteItem = Nothing
         Me.BindingNavigator.Dock = System.Windows.Forms.DockStyle.Fill

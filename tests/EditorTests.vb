@@ -129,6 +129,7 @@ Public Class EditorTests
         SelectRow(m_page, 1)
         Click(m_page.cmdEmailEdit)
         Dim reopened As frmEditOneSchedule = Editor()
+        Assert.Equal("of 1", reopened.BindingNavigatorCountItem.Text)
         CType(reopened.BindingSource1.DataSource, DataTable).Rows(0)("Email") = "ann@new.example.com"
         Click(reopened.BindingNavigatorSaveItem)
         Assert.Contains("ann@new.example.com", File.ReadAllText(ScheduleFolder("Club") & "Club.xml"))
