@@ -436,7 +436,7 @@ ErrHandler:
         Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "TimerEnabled", CStr(chkTimerEnabled.Checked))
         Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "TimerInterval", txtTimerGranularity.Text)
         Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "NextOccurrenceWidth", CStr(grdScheduledEmail.Cols(2).Width))
-        Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "SubjectWidth", CStr(grdScheduledEmail.Cols(2).Width))
+        Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "SubjectWidth", CStr(grdScheduledEmail.Cols(1).Width))
         Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "DoNotPrompt", CStr(chkDoNotPrompt.Checked))
         Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "LateEmailSendOptions", cboLateEmailSendOptions.Text)
         Call SaveSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "AutomaticBackupWanted", CStr(chkPromptForBackup.Checked))
@@ -917,7 +917,7 @@ ErrHandler:
                         actualCopyFile = GetUniqueTemplateFilename(appDataFolder & Path.DirectorySeparatorChar & Path.GetFileName(myTemplateFilePath))
                         Call WriteToLog("GetEmailTemplatePath", "Copying to unique file " & actualCopyFile)
                     Else
-                        actualCopyFile = appDataFolder
+                        actualCopyFile = appDataFolder & Path.DirectorySeparatorChar & Path.GetFileName(myTemplateFilePath)
                         Call WriteToLog("GetEmailTemplatePath", "Copying to folder " & actualCopyFile)
 
                     End If
@@ -925,8 +925,9 @@ ErrHandler:
 
                 Else
                     Call WriteToLog("GetEmailTemplatePath", "Already found: " & myTemplateFilePath)
+                    actualCopyFile = myTemplateFilePath
                 End If
-                Return appDataFolder & Path.DirectorySeparatorChar & Path.GetFileName(myTemplateFilePath)
+                Return actualCopyFile
             Else
                 lastLine = 6
                 Return myTemplateFilePath
@@ -945,11 +946,11 @@ ErrHandler:
                     actualCopyFile = GetUniqueTemplateFilename(appDataFolder & Path.DirectorySeparatorChar & Path.GetFileName(myTemplateFilePath))
                     Call WriteToLog("GetEmailTemplatePath", "Copying to unique file " & actualCopyFile)
                 Else
-                    actualCopyFile = appDataFolder
+                    actualCopyFile = appDataFolder & Path.DirectorySeparatorChar & Path.GetFileName(myTemplateFilePath)
                     Call WriteToLog("GetEmailTemplatePath", "Copying to folder " & actualCopyFile)
                 End If
                 My.Computer.FileSystem.CopyFile(templateFilePathInFile, actualCopyFile, True)
-                Return appDataFolder & Path.DirectorySeparatorChar & Path.GetFileName(myTemplateFilePath)
+                Return actualCopyFile
             Else
                 Return re
             End If

@@ -14,7 +14,7 @@ Partial Friend Class frmEditOneSchedule
 
         ''' <summary>
         ''' Exports the grid as it stands: a header row of column captions, then one line per data
-        ''' row, joined with commas.
+        ''' row, each value quoted and joined with commas.
         ''' </summary>
         Private Sub BindingNavigatorExportDataToCSV_Click(sender As Object, e As EventArgs) Handles BindingNavigatorExportDataToCSV.Click
             With SaveFileDialog1
@@ -34,9 +34,9 @@ Partial Friend Class frmEditOneSchedule
                     End If
                     Dim fs = New FileStream(.FileName, FileMode.CreateNew)
                     Using wr = New StreamWriter(fs, Encoding.UTF8)
-                        wr.WriteLine(String.Join(",", cols))
+                        wr.WriteLine(String.Join(",", cols.Select(AddressOf QuoteValue)))
                         For Each r In rows
-                            wr.WriteLine(String.Join(",", r))
+                            wr.WriteLine(String.Join(",", r.Select(AddressOf QuoteValue)))
                         Next
                     End Using
                 End If
@@ -83,11 +83,11 @@ Partial Friend Class frmEditOneSchedule
 					For i = myRecipients.Count To 1 Step -1
 						l = 8
 						l = 10
-						If myRecipients.Item(i).AddressEntry.Members Is Nothing Then
+						If myRecipients.Item(i).AddressEntry Is Nothing OrElse myRecipients.Item(i).AddressEntry.Members Is Nothing Then
 						Else
 							l = 11
 							For j As Integer = 1 To myRecipients.Item(i).AddressEntry.Members.Count
-								If myRecipients.Item(i).AddressEntry.Members IsNot Nothing Then
+								If myRecipients.Item(i).AddressEntry.Members.Item(j).Members IsNot Nothing Then
 									l = 12
 									myRecipients.Add(myRecipients.Item(i).AddressEntry.Members.Item(j).Name)
 									WriteToLog("ExpandDL", "Found DL Group " & myRecipients.Item(i).AddressEntry.Members.Item(j).Name)
@@ -161,7 +161,7 @@ Partial Friend Class frmEditOneSchedule
 				m_ScheduleFolder = m_ScheduleFolder & "\"
 			End If
 			If My.Computer.FileSystem.DirectoryExists(m_ScheduleFolder) = False Then
-				YSUtil_MakeFullPath(m_DataFilePath)
+				YSUtil_MakeFullPath(m_ScheduleFolder)
 				'Directory does not exist.  Create it.
 			End If
 			' The trailing separator is trimmed so that GetFileName returns the last folder name
@@ -170,11 +170,13 @@ Partial Friend Class frmEditOneSchedule
 			fullPath = Path.GetFullPath(m_ScheduleFolder).TrimEnd(Path.DirectorySeparatorChar)
 			folderName = Path.GetFileName(fullPath)
 			m_DataFilePath = m_ScheduleFolder & folderName & Path.GetExtension(txtDataFileLoadFilePath.Text.ToLower)
-			'Delete existing data file
-			If File.Exists(m_DataFilePath) = True Then
-				File.Delete(m_DataFilePath)
+			'Delete existing data file, unless it is the file being imported again
+			If String.Compare(Path.GetFullPath(txtDataFileLoadFilePath.Text), Path.GetFullPath(m_DataFilePath), True) <> 0 Then
+				If File.Exists(m_DataFilePath) = True Then
+					File.Delete(m_DataFilePath)
+				End If
+				My.Computer.FileSystem.CopyFile(txtDataFileLoadFilePath.Text, m_DataFilePath, True)
 			End If
-			My.Computer.FileSystem.CopyFile(txtDataFileLoadFilePath.Text, m_DataFilePath, True)
 			chkUseDataAddresses.Checked = True
 			' For any other extension m_DataTable keeps its previous contents, but the rest still
 			' runs.

@@ -55,32 +55,35 @@ Partial Friend Class frmEditOneSchedule
             ' Only checking a box clears the others. Unchecking the selected box runs nothing
             ' here, so the form can be left with no pattern selected.
             If chkRepeatDaily.Checked Then
-                ' Assigning Checked on the other boxes raises their CheckStateChanged handlers.
-                ' Setting this flag first makes those nested calls return at once, so they neither
-                ' clear boxes again nor change the random-pattern controls.
+                ' Assigning Checked on the other boxes can raise their handlers. Setting this flag
+                ' first makes those nested calls return at once, so they do not clear boxes again.
+                ' Random is cleared after the flag is dropped, so its CheckedChanged handler
+                ' enables the start-time and end-date controls again.
                 m_initializing = True
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatYearly.Checked = False
-                chkRepeatRandom.Checked = False
                 chkRepeatHourly.Checked = False
                 m_initializing = False
+                chkRepeatRandom.Checked = False
             End If
         End If
     End Sub
 
     ''' <summary>
-    ''' Same rule as the daily handler: checking monthly clears daily, yearly, hourly and random
-    ''' while m_initializing is held.
+    ''' Same rule as the daily handler: checking monthly clears daily, weekly, yearly, hourly and
+    ''' random.
     ''' </summary>
     Private Sub chkRepeatMonthly_CheckStateChanged(sender As Object, e As EventArgs) Handles chkRepeatMonthly.CheckStateChanged
         If Not m_initializing Then
             If chkRepeatMonthly.Checked Then
                 m_initializing = True
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatYearly.Checked = False
                 chkRepeatHourly.Checked = False
-                chkRepeatRandom.Checked = False
                 m_initializing = False
+                chkRepeatRandom.Checked = False
             End If
         End If
     End Sub
@@ -93,10 +96,11 @@ Partial Friend Class frmEditOneSchedule
             If chkRepeatYearly.Checked Then
                 m_initializing = True
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatHourly.Checked = False
-                chkRepeatRandom.Checked = False
                 m_initializing = False
+                chkRepeatRandom.Checked = False
             End If
         End If
     End Sub
@@ -109,10 +113,11 @@ Partial Friend Class frmEditOneSchedule
             If chkRepeatHourly.Checked Then
                 m_initializing = True
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatYearly.Checked = False
-                chkRepeatRandom.Checked = False
                 m_initializing = False
+                chkRepeatRandom.Checked = False
             End If
         End If
     End Sub
@@ -121,11 +126,12 @@ Partial Friend Class frmEditOneSchedule
     ''' Besides clearing the other patterns, this is the only handler that enables or disables the
     ''' start-time and end-date controls.
     ''' </summary>
-    Private Sub chkRepeatRandom_CheckedStateChanged(sender As Object, e As EventArgs) Handles chkRepeatRandom.CheckStateChanged
+    Private Sub chkRepeatRandom_CheckedStateChanged(sender As Object, e As EventArgs) Handles chkRepeatRandom.CheckedChanged
         If Not m_initializing Then
             If chkRepeatRandom.Checked Then
                 m_initializing = True
                 chkRepeatDaily.Checked = False
+                chkRepeatWeekly.Checked = False
                 chkRepeatMonthly.Checked = False
                 chkRepeatYearly.Checked = False
                 chkRepeatHourly.Checked = False
@@ -146,9 +152,8 @@ Partial Friend Class frmEditOneSchedule
                 Label2.ForeColor = Drawing.Color.LightGray
                 m_initializing = False
             Else
-                ' This branch runs only when the user unchecks random itself. When another pattern
-                ' handler clears random, m_initializing is already set, so this handler returns
-                ' before reaching here.
+                ' This branch runs when random is unchecked, by the user or by another pattern's
+                ' handler, which clears random after dropping m_initializing.
                 m_initializing = True
                 Frame1.Enabled = True
                 Label3.ForeColor = Drawing.Color.Black

@@ -383,8 +383,8 @@ ErrHandler:
 
         iStep = 29
         ' ResolveAll returns False if any recipient cannot be matched. The message is reopened
-        ' modally until every recipient resolves or the user clicks Cancel. Cancel only ends the
-        ' loop: the subject, account, save and delete below still run.
+        ' modally until every recipient resolves or the user clicks Cancel. Cancel discards the
+        ' edited item and leaves the template file as it was.
         Dim blnResolved As Boolean = myTemplateEmail.Recipients.ResolveAll()
         While (Not blnResolved)
             'show alert to user.  If they click Cancel, then throw the email away and don't continue
@@ -401,7 +401,9 @@ ErrHandler:
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 blnResolved = myTemplateEmail.Recipients.ResolveAll()
             Else
-                blnResolved = True
+                myTemplateEmail.Delete()
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                Exit Sub
             End If
         End While
 

@@ -157,9 +157,10 @@ ErrorHandler:
             origFolderName = System.IO.Path.GetFullPath(txtDataDirectory.Text).TrimEnd(System.IO.Path.DirectorySeparatorChar)
             origFolderNameWithSlash = System.IO.Path.GetFileName(origFolderName)
 
-            ' The data directory can only be changed to a folder that does not exist yet. An
+            ' The data directory can only be changed to a folder that does not exist yet, or be
+            ' kept as the schedule's own folder when a new template was chosen for it. Any other
             ' existing folder is refused, so this schedule's files are never mixed into it.
-            If My.Computer.FileSystem.DirectoryExists(txtDataDirectory.Text) = False Then
+            If My.Computer.FileSystem.DirectoryExists(txtDataDirectory.Text) = False OrElse txtDataDirectory.Text = System.IO.Path.GetDirectoryName(m_EditScheduledEmail.TemplateFilePath) & "\" Then
                 'Does not exist, make it exist
                 YSUtil_MakeFullPath(txtDataDirectory.Text)
                 Dim files() As String
@@ -417,14 +418,14 @@ ErrorHandler:
 
             End If
             lastLineNumber = 42
-            ' m_saving stops FormClosed from asking "Save changes?" again while Close runs.
+            ' m_saving stops FormClosing from asking "Save changes?" again while Close runs.
             ' AllDone is raised with Ok whenever this point is reached, including after a load or
             ' save failure message.
             m_saving = True
             m_result = MsgBoxResult.Ok
             RaiseEvent AllDone(m_result)
 
-            ' When called from FormClosed the form is already closing, so Close is not called
+            ' When called from FormClosing the form is already closing, so Close is not called
             ' again.
             If Not m_formClosing Then Me.Close()
             m_saving = False
@@ -442,7 +443,7 @@ ErrorHandler:
         Close()
     End Sub
 
-    Private Sub frmEditOneSchedule_FormClosed(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmEditOneSchedule_FormClosing(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         On Error GoTo ErrHandler
         If m_saving = False Then
             ' An enabled OK button is taken to mean there are unsaved changes.
@@ -457,6 +458,13 @@ ErrorHandler:
                     ' the closing handler.
                     m_formClosing = True
                     cmdOK_Click(Me, New EventArgs())
+                    m_formClosing = False
+                    ' A check in cmdOK_Click that refuses the save keeps the form open with its
+                    ' edits.
+                    If m_result <> MsgBoxResult.Ok Then
+                        eventArgs.Cancel = True
+                        Exit Sub
+                    End If
                 End If
             Else
                 'Nothing's changed - no need to save item

@@ -197,9 +197,10 @@ Partial Friend Class frmEditOneSchedule
                             Call WriteToLog("frmEditOneSchedule.Load", "Warning: randomRecurrenceValues is Nothing!")
                         End If
 
-                        Dim randomDateValues As List(Of DateTime) = recurrVals.Values
-                        If recurrVals Is Nothing Then
+                        Dim randomDateValues As List(Of DateTime) = If(recurrVals Is Nothing, Nothing, recurrVals.Values)
+                        If randomDateValues Is Nothing Then
                             Call WriteToLog("frmEditOneSchedule.Load", "Warning: randomDateValues is Nothing!")
+                            randomDateValues = New List(Of DateTime)
                         End If
                         Call WriteToLog("frmEditOneSchedule.Load", "Values.Count: " & CType(randomDateValues.Count, String))
                         ' The loop is 1-based, so the list is read at i - 1. Each date becomes one

@@ -117,7 +117,6 @@ Partial Friend Class frmEditOneSchedule
     End Sub
 
     Private Sub txtWeekOccurrence_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtWeekOccurrence.TextChanged
-        optDailyWeekday.Checked = True
         SetDirty()
     End Sub
 
@@ -287,7 +286,16 @@ Partial Friend Class frmEditOneSchedule
     End Sub
 
     Private Sub chkRepeatWeekly_CheckedChanged(sender As Object, e As EventArgs) Handles chkRepeatWeekly.CheckedChanged
-
+        ' Same rule as the daily handler, applied to weekly.
+        If Not m_initializing AndAlso chkRepeatWeekly.Checked Then
+            m_initializing = True
+            chkRepeatDaily.Checked = False
+            chkRepeatMonthly.Checked = False
+            chkRepeatYearly.Checked = False
+            chkRepeatHourly.Checked = False
+            m_initializing = False
+            chkRepeatRandom.Checked = False
+        End If
         SetDirty()
 
     End Sub

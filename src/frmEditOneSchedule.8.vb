@@ -454,6 +454,9 @@ iResponseErr:
 
         Catch ex As Exception
             YSUtil_MsgBox("Error occurred.  LastLineNumber: " & iLastLine & ";  Reason: " & ex.Message, CType(0, MsgBoxResult), "RecurringEmailPro.ConvertExcelToCSV")
+            If excelApp IsNot Nothing Then excelApp.Quit()
+            YSUtil_DestroyComObject(excelWorkBook)
+            YSUtil_DestroyComObject(excelApp)
         End Try
         ' The CSV path is returned even when conversion failed, so the file may not exist.
         Return CsvFilename
@@ -576,14 +579,14 @@ iResponseErr:
         Dim strEmailTo As String
 
         strEmailTo = emailAddress.Trim
-        strEmailTo = StripQuotes(emailAddress)
+        strEmailTo = StripQuotes(strEmailTo)
         ' Carriage returns, line feeds, tabs and spaces are all removed, including any inside the
         ' address.
         strEmailTo = strEmailTo.Replace(Chr(13), "")
         strEmailTo = strEmailTo.Replace(Chr(10), "")
         strEmailTo = strEmailTo.Replace(Chr(9), "")
         strEmailTo = strEmailTo.Replace(Chr(32), "")
-        Dim iAscChar As Integer = Asc(Strings.Right(strEmailTo, 1))
+        Dim iAscChar As Integer = If(strEmailTo = "", 0, Asc(Strings.Right(strEmailTo, 1)))
         If iAscChar >= 128 Then 'get rid of copyright/trademark symbols
             strEmailTo = Strings.Left(strEmailTo, Len(strEmailTo) - 1)
         End If

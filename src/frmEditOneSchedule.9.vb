@@ -220,8 +220,8 @@ Partial Class frmEditOneSchedule
 
     End Sub
     ''' <summary>
-    ''' Writes the visible grid with header texts as the first line. The new-row placeholder is left
-    ''' out, and empty cells become "".
+    ''' Writes the visible grid, every value quoted, with header texts as the first line. The new-row
+    ''' placeholder is left out, and empty cells become "".
     ''' </summary>
     Private Sub SaveDataGridToCSV(ByVal FilePath As Object)
         ' First save all cells to an array (or a list!)
@@ -245,10 +245,10 @@ Partial Class frmEditOneSchedule
         Using sw = New StreamWriter(outputDelimitedFile, System.Text.Encoding.UTF8)
             ' Write header contents by joining the array (column headers), 
             ' delimit by comma
-            sw.WriteLine(String.Join(",", columnHeaders))
+            sw.WriteLine(String.Join(",", columnHeaders.Select(AddressOf QuoteValue)))
             For Each row As String() In QueryResults
                 ' Join row using ,
-                sw.WriteLine(String.Join(",", row))
+                sw.WriteLine(String.Join(",", row.Select(AddressOf QuoteValue)))
             Next
 
         End Using
@@ -280,8 +280,8 @@ Partial Class frmEditOneSchedule
                                                        Function(c As DataGridViewCell) If(c.Value IsNot Nothing, c.Value.ToString(), ""))
 
 
-            If File.Exists(FilePath) Then
-                File.Delete(FilePath)
+            If File.Exists(strCSVPath) Then
+                File.Delete(strCSVPath)
             End If
             Dim outputDelimitedFile = New FileStream(strCSVPath, FileMode.CreateNew)
             ' Specify file, instance of StreamWriter and Encoding
@@ -290,13 +290,13 @@ Partial Class frmEditOneSchedule
                 ' Write header contents by joining the array (column headers), 
                 ' delimit by comma
                 If bAddHeader = True Then
-                    sw.WriteLine(String.Join(",", columnHeaders))
+                    sw.WriteLine(String.Join(",", columnHeaders.Select(AddressOf QuoteValue)))
                 End If
 
 
                 For Each row As String() In QueryResults
                     ' Join row using ,
-                    sw.WriteLine(String.Join(",", row))
+                    sw.WriteLine(String.Join(",", row.Select(AddressOf QuoteValue)))
                 Next
             End Using
         Catch ex As Exception
@@ -359,6 +359,9 @@ Partial Class frmEditOneSchedule
             strMsg = "Error occurred." & "  " & "LastLineNumber: " & lastNumber & ";" & "  " & "Reason: " & ex.Message
 
             YSUtil_MsgBox(strMsg, 0, "RecurringEmailPro.SaveDataGridToXLS")
+            If excel IsNot Nothing Then excel.Quit()
+            YSUtil_DestroyComObject(workbook)
+            YSUtil_DestroyComObject(excel)
         End Try
     End Sub
     Private Sub BindingNavigatorDeleteItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BindingNavigatorDeleteItem.Click

@@ -53,13 +53,21 @@ Public Class EditorTests
     <Fact>
     Public Sub Recurrence_OnePatternAtATimeRandomGreysTheDatesAndItsDatesReload()
         AddSchedule(m_page, "Random", Sub(ed)
+                                          Click(ed.chkRepeatWeekly)
                                           Click(ed.chkRepeatDaily)
+                                          Assert.False(ed.chkRepeatWeekly.Checked)
+                                          ed.optDailyDay.Checked = True
+                                          ed.txtWeekOccurrence.Text = "2"
+                                          Assert.True(ed.optDailyDay.Checked)
                                           Click(ed.chkRepeatMonthly)
                                           Assert.False(ed.chkRepeatDaily.Checked)
                                           Click(ed.chkRepeatRandom)
                                           Assert.False(ed.chkRepeatMonthly.Checked)
                                           Assert.False(ed.Frame1.Enabled)
                                           Assert.False(ed.Frame3.Enabled)
+                                          Click(ed.chkRepeatHourly)
+                                          Assert.True(ed.Frame1.Enabled AndAlso ed.Frame3.Enabled)
+                                          Click(ed.chkRepeatRandom)
                                           Part(ed, "dtpRandomDate").Value = New Date(2031, 3, 4)
                                           Part(ed, "dtpRandomTime").Value = New Date(2031, 3, 4, 10, 15, 0)
                                           Click(Part(ed, "cmdRandomAddDate"))
@@ -107,6 +115,7 @@ Public Class EditorTests
                                            ed.chkRepeatDaily.Checked = True
                                            ed.txtDataFileLoadFilePath.Text = AppData & "people.csv"
                                            Click(ed.cmdImportData)
+                                           Click(ed.cmdImportData)
                                            Assert.Equal("Smith, Ann", CType(ed.BindingSource1.DataSource, DataTable).Rows(0)("Name"))
                                        End Sub)
         Dim schedule As CScheduledEmail = Stored().Single()
@@ -131,11 +140,12 @@ Public Class EditorTests
         Dim reopened As frmEditOneSchedule = Editor()
         Assert.Equal("of 1", reopened.BindingNavigatorCountItem.Text)
         CType(reopened.BindingSource1.DataSource, DataTable).Rows(0)("Email") = "ann@new.example.com"
+        CType(reopened.BindingSource1.DataSource, DataTable).Rows(0)("Name") = "Smith, Ann"
         Click(reopened.BindingNavigatorSaveItem)
         Assert.Contains("ann@new.example.com", File.ReadAllText(ScheduleFolder("Club") & "Club.xml"))
-        Assert.Contains("ann@new.example.com", File.ReadAllText(ScheduleFolder("Club") & "Club.csv"))
+        Assert.Equal(New Object() {"Smith, Ann", "ann@new.example.com"}, GlobalShared.GetDataTabletFromCSVFile(ScheduleFolder("Club") & "Club.csv").Rows(0).ItemArray)
         Click(reopened.BindingNavigatorExportDataToCSV, PickFile(AppData & "export.csv"))
-        Assert.Equal({"Name,Email", "Ann,ann@new.example.com"}, File.ReadAllLines(AppData & "export.csv"))
+        Assert.Equal({"""Name"",""Email""", """Smith, Ann"",""ann@new.example.com"""}, File.ReadAllLines(AppData & "export.csv"))
     End Sub
 
     <Fact>
@@ -148,6 +158,7 @@ Public Class EditorTests
         Dim table As DataTable = CType(ed.BindingSource1.DataSource, DataTable)
         Assert.Equal("ann@example.com", table.Rows.Cast(Of DataRow).Single()("Email"))
         table.Rows(0)("Email") = "ann@new.example.com"
+        File.WriteAllText(ScheduleFolder("Create Template Temp") & "Create Template Temp.xls.csv", "Name,Email" & vbCrLf & "Ann,ann@old.example.com" & vbCrLf)
         Click(ed.BindingNavigatorSaveItem)
         Dim saved As String = GlobalShared.ConvertExcelToCSV(ScheduleFolder("Create Template Temp") & "Create Template Temp.xls")
         Assert.Contains("ann@new.example.com", File.ReadAllText(saved))
@@ -191,6 +202,8 @@ Public Class EditorTests
         Assert.Equal({"Save changes?"}, Click(ed.cmdCancel, Press(DialogResult.No)))
         Assert.Empty(Stored())
         ed = EditorWithTemplate(m_page, "Kept")
+        Assert.Equal({"Save changes?", "Please tick the box of the pattern the email repeats on."}, Click(ed.cmdCancel, Press(DialogResult.Yes), Press(DialogResult.OK)))
+        Assert.True(ed.Visible)
         ed.chkRepeatDaily.Checked = True
         Dim messages = Answering(Sub() Invoke(ed, "OnKeyPress", New KeyPressEventArgs(ChrW(27))), Press(DialogResult.Yes))
         Assert.Equal({"Save changes?"}, messages)

@@ -54,6 +54,15 @@ Public Class PageTests
         Assert.Equal("Status", schedule.Name)
         Assert.Equal(4, RecurrenceGenerator.RecurrenceHelper.GetFriendlySeriesInfo(schedule.SeriesInfo).DailyRegenEveryXDays)
         Assert.Single(GridRows(page))
+        Dim chosen As Microsoft.Office.Interop.Outlook.MailItem = New Microsoft.Office.Interop.Outlook.Application().CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem)
+        chosen.Subject = "Status"
+        chosen.Body = "Revised"
+        chosen.SaveAs(AppData & "status.oft")
+        SelectRow(page, 1)
+        Click(page.cmdEmailEdit)
+        Click(Editor().cmdChooseExistingTemplate, PickFile(AppData & "status.oft"))
+        Click(Editor().cmdOk)
+        Assert.Contains("Revised", File.ReadAllText(Stored().Single().TemplateFilePath))
     End Sub
 
     <Fact>
