@@ -316,7 +316,7 @@ ErrorHandler:
                     scheduledEmail.TemplateFilePath = m_EditScheduledEmail.TemplateFilePath
                     scheduledEmail.SendToIndividuallyDataPath = m_EditScheduledEmail.SendToIndividuallyDataPath
                     scheduledEmail.SendToIndividuallyDataDateTime = m_EditScheduledEmail.SendToIndividuallyDataDateTime
-                    scheduledEmail.Subject = lblEditing.Text
+                    scheduledEmail.Subject = m_subject
                     scheduledEmail.Name = m_subject
                     lastLineNumber = 14
                     scheduledEmail.SeriesInfo = GetSeriesInfo()
