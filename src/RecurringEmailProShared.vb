@@ -214,7 +214,7 @@ Namespace Global.RecurringEmailPro.RecurringEmailProShared
         End Sub
 
         ''' <summary>A CSV with a header row; fields may be quoted, with "" for a quote inside.</summary>
-        Public Function GetDataTabletFromCSVFile(ByVal csvFilePath As String) As DataTable
+        Public Function GetDataTableFromCSVFile(ByVal csvFilePath As String) As DataTable
             Dim table As New DataTable("EmailsData")
             Using parser As New TextFieldParser(csvFilePath)
                 parser.SetDelimiters(",")

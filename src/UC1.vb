@@ -566,12 +566,12 @@ ErrHandler:
                     If scheduledEmail.SendToIndividuallyDataDateTime < File.GetLastWriteTime(scheduledEmail.DataFilePath) Then
 
                         If Path.GetExtension(scheduledEmail.DataFilePath.ToLower()) = ".csv" Or Path.GetExtension(scheduledEmail.DataFilePath.ToLower()) = ".txt" Then
-                            RecurringEmailProShared.GlobalShared.m_DataTable = RecurringEmailProShared.GlobalShared.GetDataTabletFromCSVFile(scheduledEmail.DataFilePath)
+                            RecurringEmailProShared.GlobalShared.m_DataTable = RecurringEmailProShared.GlobalShared.GetDataTableFromCSVFile(scheduledEmail.DataFilePath)
                         ElseIf Path.GetExtension(scheduledEmail.DataFilePath.ToLower()) = ".xls" Or Path.GetExtension(scheduledEmail.DataFilePath.ToLower()) = ".xlsx" Then
                             ' Excel data is converted to a temporary CSV, which is deleted once
                             ' loaded.
                             Dim csvFilePath As String = RecurringEmailProShared.GlobalShared.ConvertExcelToCSV(scheduledEmail.DataFilePath)
-                            RecurringEmailProShared.GlobalShared.m_DataTable = RecurringEmailProShared.GlobalShared.GetDataTabletFromCSVFile(csvFilePath)
+                            RecurringEmailProShared.GlobalShared.m_DataTable = RecurringEmailProShared.GlobalShared.GetDataTableFromCSVFile(csvFilePath)
 
                             YSUtil_DeleteFile(csvFilePath)
 
@@ -1065,10 +1065,10 @@ ErrHandler:
     Private Sub grdScheduledEmail_MouseMove(sender As Object, e As MouseEventArgs) Handles grdScheduledEmail.MouseMove
         Call HandleMouseMove(grdScheduledEmail.Name)
     End Sub
-    Private Sub chkDoNotPromptEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles chkDoNotPrompt.CheckedChanged
+    Private Sub chkDoNotPrompt_CheckedChanged(sender As Object, e As EventArgs) Handles chkDoNotPrompt.CheckedChanged
         Call SetDirty()
     End Sub
-    Private Sub cboLateEmailHandling_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboLateEmailSendOptions.SelectedIndexChanged
+    Private Sub cboLateEmailSendOptions_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboLateEmailSendOptions.SelectedIndexChanged
         Call SetDirty()
     End Sub
     Private Sub chkPromptForBackup_CheckedChanged(sender As Object, e As EventArgs) Handles chkPromptForBackup.CheckedChanged

@@ -472,11 +472,10 @@ iResponseErr:
         Dim iCurrentRow As Integer
         iCurrentRow = 1
 
-        ' Despite its name, iColumn holds the used-range row count, which is the upper bound for
-        ' the scan.
-        Dim iColumn As Integer = myExcelWorkSheet.UsedRange.Rows.Count()
+        ' The used-range row count is the upper bound for the scan.
+        Dim iRowCount As Integer = myExcelWorkSheet.UsedRange.Rows.Count()
 
-        WriteToLog("GetLastRow", "Excel says last row is " & iColumn)
+        WriteToLog("GetLastRow", "Excel says last row is " & iRowCount)
         Dim bContinue As Boolean = True
 
         Dim objRange As Microsoft.Office.Interop.Excel.Range
@@ -511,7 +510,7 @@ iResponseErr:
                 iCurrentRow += 1
                 ' With a used-range count of 10, the scan stops once iCurrentRow reaches 10 and
                 ' returns 10.
-                If iCurrentRow >= iColumn Then
+                If iCurrentRow >= iRowCount Then
                     'No need to go further
                     bContinue = False
                     Exit While

@@ -152,11 +152,7 @@ Partial Friend Class frmEditOneSchedule
 
     End Sub
 
-    ''' <summary>
-    ''' This handler is wired to txtPerformSendReceiveEveryNMessagesdelay, the delay box, and not to
-    ''' a control named txtDelay.
-    ''' </summary>
-    Private Sub txtDelay_TextChanged(sender As Object, e As EventArgs) Handles txtPerformSendReceiveEveryNMessagesdelay.TextChanged
+    Private Sub txtPerformSendReceiveEveryNMessagesdelay_TextChanged(sender As Object, e As EventArgs) Handles txtPerformSendReceiveEveryNMessagesdelay.TextChanged
 
         SetDirty()
 

@@ -65,7 +65,6 @@ Partial Friend Class frmEditOneSchedule
         objTempItem = m_olApp.CreateItemFromTemplate(fullPathName)
 
         lastLineNumber = 22
-        relativePathName = "Create Template Temp.msg"
         objTempItem.SaveAs(appSetting & relativePathName, Outlook.OlSaveAsType.olMSGUnicode)
 
         m_templateFilePath = appSetting & relativePathName
@@ -91,11 +90,6 @@ Partial Friend Class frmEditOneSchedule
         lblEditing.Font = New Drawing.Font(lblEditing.Font, Drawing.FontStyle.Regular)
         lastLineNumber = 34
         lblEditing.Text = YSUtil_MakeValidFileName(subject)
-        Dim origFolderName As String
-        Dim origFolderNameWithSlash As String
-
-        origFolderName = System.IO.Path.GetFullPath(m_ScheduleFolder).TrimEnd(System.IO.Path.DirectorySeparatorChar)
-        origFolderNameWithSlash = System.IO.Path.GetFileName(origFolderName)
 
         SetDirty()
 
@@ -119,7 +113,7 @@ ErrorHandler:
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
         On Error GoTo ErrorHandler
 
-        Dim item As RecurringEmailProShared.CScheduledEmails
+        Dim scheduledEmails As RecurringEmailProShared.CScheduledEmails
         Dim I As Integer
         Dim result As Boolean
         Dim scheduledEmail As CScheduledEmail = Nothing
@@ -128,7 +122,7 @@ ErrorHandler:
         ' labels, not source lines.
         Dim lastLineNumber As Integer = 2
 
-        Dim lastMessageChar As Char
+        Dim lastChar As Char
 
         ' The label holds the template's subject; while it is empty nothing is saved.
         If lblEditing.Text = "" Then
@@ -137,10 +131,10 @@ ErrorHandler:
         End If
 
         '-- Is last char in data directory a "\"?
-        lastMessageChar = txtDataDirectory.Text.Chars(txtDataDirectory.Text.Length - 1)
+        lastChar = txtDataDirectory.Text.Chars(txtDataDirectory.Text.Length - 1)
         ' Forces a trailing backslash so the text compares equal to m_ScheduleFolder, which ends
         ' in one, and so appending a file name builds a path inside the folder.
-        If lastMessageChar <> "\" Then
+        If lastChar <> "\" Then
             '-- Need to put on a "\"
             txtDataDirectory.Text = txtDataDirectory.Text & "\"
         End If
@@ -149,13 +143,13 @@ ErrorHandler:
         ' template pick, are moved into the new data directory.
         If m_ScheduleFolder <> txtDataDirectory.Text Then
 
-            Dim origFolderName As String
-            Dim origFolderNameWithSlash As String
+            Dim fullPath As String
+            Dim folderName As String
 
             ' TrimEnd drops the trailing separator added above so that GetFileName returns the
             ' last folder name ("Weekly") rather than an empty string.
-            origFolderName = System.IO.Path.GetFullPath(txtDataDirectory.Text).TrimEnd(System.IO.Path.DirectorySeparatorChar)
-            origFolderNameWithSlash = System.IO.Path.GetFileName(origFolderName)
+            fullPath = System.IO.Path.GetFullPath(txtDataDirectory.Text).TrimEnd(System.IO.Path.DirectorySeparatorChar)
+            folderName = System.IO.Path.GetFileName(fullPath)
 
             ' The data directory can only be changed to a folder that does not exist yet, or be
             ' kept as the schedule's own folder when a new template was chosen for it. Any other
@@ -178,7 +172,7 @@ ErrorHandler:
                     ' For example, "C:\Data\Weekly\" gives "C:\Data\Weekly\Weekly.msg" and
                     ' "Weekly.csv". Files that share an extension land on the same target, and
                     ' with overwrite on, the last one copied wins.
-                    copiedFilePath = txtDataDirectory.Text & origFolderNameWithSlash & fileExt
+                    copiedFilePath = txtDataDirectory.Text & folderName & fileExt
                     My.Computer.FileSystem.CopyFile(filename, copiedFilePath, True)
 
                     If fileExt = ".msg" Then
@@ -202,11 +196,11 @@ ErrorHandler:
             ' branch instead of moving again.
             m_ScheduleFolder = txtDataDirectory.Text
         Else
-            Dim origFolderName As String
-            Dim origFolderNameWithSlash As String
+            Dim fullPath As String
+            Dim folderName As String
 
-            origFolderName = System.IO.Path.GetFullPath(txtDataDirectory.Text).TrimEnd(System.IO.Path.DirectorySeparatorChar)
-            origFolderNameWithSlash = System.IO.Path.GetFileName(origFolderName)
+            fullPath = System.IO.Path.GetFullPath(txtDataDirectory.Text).TrimEnd(System.IO.Path.DirectorySeparatorChar)
+            folderName = System.IO.Path.GetFileName(fullPath)
 
 
             Dim files() As String
@@ -222,7 +216,7 @@ ErrorHandler:
                 fileExt = IO.Path.GetExtension(filename).ToLower()
                 ' Nothing is copied here. The paths are rebuilt on the assumption that the folder
                 ' already holds files named after it, as the move branch above leaves them.
-                copiedFilePath = txtDataDirectory.Text & origFolderNameWithSlash & fileExt
+                copiedFilePath = txtDataDirectory.Text & folderName & fileExt
                 If fileExt = ".msg" Then
                     m_EditScheduledEmail.TemplateFilePath = copiedFilePath
                 ElseIf fileExt = ".xml" Then
@@ -278,11 +272,11 @@ ErrorHandler:
             End If
 
             lastLineNumber = 6
-            item = New CScheduledEmails
+            scheduledEmails = New CScheduledEmails
 
             ' Load reads all schedules and Save below writes all of them back, so the edit is
             ' applied to the loaded copy of the matching record.
-            result = item.Load
+            result = scheduledEmails.Load
             If result = True Then
                 lastLineNumber = 8
                 'Create new.
@@ -291,16 +285,16 @@ ErrorHandler:
                 If m_EditScheduledEmail Is Nothing Or m_EditScheduledEmail.Name Is Nothing Then
                     'Creating a new record.  Nothing in the grid yet.
                     scheduledEmail = New CScheduledEmail
-                    item.Add(scheduledEmail)
-                    GlobalShared.WriteToLog("frmEditOneSchedule.cmdOK", "scheduledEmails.Count: " & item.Count)
+                    scheduledEmails.Add(scheduledEmail)
+                    GlobalShared.WriteToLog("frmEditOneSchedule.cmdOK", "scheduledEmails.Count: " & scheduledEmails.Count)
 
                 Else
                     'We are editing.  "result" true indicates that the item has been loaded so we can access it and set it's properties.
                     lastLineNumber = 10
                     ' Every non-matching row resets scheduledEmail. If no ID matches, it stays
                     ' Nothing and the block below saves nothing.
-                    For I = 0 To item.Count - 1
-                        scheduledEmail = item.Item(I)
+                    For I = 0 To scheduledEmails.Count - 1
+                        scheduledEmail = scheduledEmails.Item(I)
                         If scheduledEmail.ID = m_EditScheduledEmail.ID Then
                             Exit For
                         Else
@@ -329,7 +323,6 @@ ErrorHandler:
 
                     lastLineNumber = 16
                     scheduledEmail.FirstSendDate = GetFirstOccurrence(scheduledEmail.SeriesInfo)
-                    lastLineNumber = 18
                     lastLineNumber = 20
                     If Me.chkSendFiles.Checked Then
                         scheduledEmail.SendTheseFilesWanted = True
@@ -396,7 +389,7 @@ ErrorHandler:
                     End If
 
                     'Try to save the whole scheduledEmailsEngine object
-                    result = item.Save
+                    result = scheduledEmails.Save
                     If result = True Then
                         'Save was successful
 

@@ -8,18 +8,14 @@ Imports C1.Win.C1SuperTooltip
 Partial Class frmEditOneSchedule
     Inherits System.Windows.Forms.Form
 
-#Region " MISC Initializations, setting the default date "
-
     Private Sub cmdImportContacts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportContacts.Click
 
-        Dim lastNumber As Integer
         Dim cSession As Redemption.RDOSession
-        Dim apt As Integer
-        Dim oApp As Microsoft.Office.Interop.Outlook.NameSpace
+        Dim ooNamespace As Microsoft.Office.Interop.Outlook.NameSpace
 
         Dim i As Integer
         Dim oAddrX As Redemption.RDOAddressEntry
-        Dim oColl As Redemption.RDOSelectNamesDialog
+        Dim selectNamesDialog As Redemption.RDOSelectNamesDialog
         Dim oRes As Boolean
         Dim emailTable As DataTable
         Dim nCount As Integer
@@ -40,26 +36,24 @@ Partial Class frmEditOneSchedule
             DataGridData.EndEdit()  ' must commit the last edited cell
 
 
-            oApp = CType(m_olApp, Microsoft.Office.Interop.Outlook._Application).GetNamespace("MAPI")
+            ooNamespace = CType(m_olApp, Microsoft.Office.Interop.Outlook._Application).GetNamespace("MAPI")
 
 
-            Dim yakkAddress As Object = CreateObject("SSOutlook.SSRDOSession")
-
-            cSession = yakkAddress
+            cSession = CreateObject("SSOutlook.SSRDOSession")
             ' Assigning Outlook's MAPIOBJECT makes the Redemption session share Outlook's
             ' logged-on MAPI session.
-            cSession.MAPIOBJECT = oApp.MAPIOBJECT
-            oApp = Nothing
+            cSession.MAPIOBJECT = ooNamespace.MAPIOBJECT
+            ooNamespace = Nothing
 
-            oColl = cSession.GetSelectNamesDialog
+            selectNamesDialog = cSession.GetSelectNamesDialog
 
-            oColl.ActiveRecipientSelector = Redemption.rdoMailRecipientType.olTo
-            oColl.NumberOfRecipientSelectors = 2
-            oColl.AllowMultipleSelection = True
-            oColl.SetDefaultDisplayMode(Redemption.rdoDefaultSelectNamesDisplayMode.olDefaultMail)
-            oColl.ForceResolution = False
+            selectNamesDialog.ActiveRecipientSelector = Redemption.rdoMailRecipientType.olTo
+            selectNamesDialog.NumberOfRecipientSelectors = 2
+            selectNamesDialog.AllowMultipleSelection = True
+            selectNamesDialog.SetDefaultDisplayMode(Redemption.rdoDefaultSelectNamesDisplayMode.olDefaultMail)
+            selectNamesDialog.ForceResolution = False
             ' Display returns False when the dialog is cancelled, and then nothing is changed.
-            oRes = oColl.Display
+            oRes = selectNamesDialog.Display
             If oRes Then
                 ' create a new DataTable.
                 emailTable = New DataTable("EmailsData")
@@ -69,28 +63,27 @@ Partial Class frmEditOneSchedule
                 emailTable.Columns.Add("CompanyName", System.Type.GetType("System.String"))
 
 
-                For i = 1 To oColl.Recipients.Count
-                    Dim oRec As Redemption.RDORecipient = oColl.Recipients.Item(i)
+                For i = 1 To selectNamesDialog.Recipients.Count
+                    Dim oRec As Redemption.RDORecipient = selectNamesDialog.Recipients.Item(i)
 
                     oAddrX = oRec.AddressEntry
-                    Dim uStuct As GlobalShared.NamesStut
-                    uStuct = New GlobalShared.NamesStut
+                    Dim Names As New GlobalShared.NamesStut
                     ' Entries that expose Members are skipped, so only single addresses are
                     ' imported. Unresolved recipients with no address entry are skipped too.
                     If Not oAddrX Is Nothing AndAlso oAddrX.Members Is Nothing Then
                         Try
                             ' If the SMTP address cannot be read, the entry's display name is
                             ' stored as the email instead.
-                            uStuct.Email = oAddrX.SMTPAddress
+                            Names.Email = oAddrX.SMTPAddress
                         Catch ex As System.Exception
-                            uStuct.Email = oAddrX.Name
+                            Names.Email = oAddrX.Name
                         End Try
-                        uStuct.FirstName = oAddrX.FirstName
-                        uStuct.LastName = oAddrX.LastName
-                        ScanForNames(uStuct)
+                        Names.FirstName = oAddrX.FirstName
+                        Names.LastName = oAddrX.LastName
+                        ScanForNames(Names)
 
-                        strFullName = uStuct.FirstName & " " & uStuct.LastName
-                        strEmail = uStuct.Email
+                        strFullName = Names.FirstName & " " & Names.LastName
+                        strEmail = Names.Email
                         ''new row in the table
                         foundRows = emailTable.Select("Email ='" & strEmail.Replace("'", "''") & "'")
 
@@ -125,7 +118,7 @@ Partial Class frmEditOneSchedule
                     frmEditOneSchedule.WriteDataTable(emailTable, strmwr, True)
                 End Using
                 ' The CSV is read back so the shared m_DataTable matches exactly what was written.
-                m_DataTable = GetDataTabletFromCSVFile(dirName & "\" & currentProjectFolder & ".csv")
+                m_DataTable = GetDataTableFromCSVFile(dirName & "\" & currentProjectFolder & ".csv")
                 ToolStripStatusLabel1.Text = "Import contacts complete added " & nCount.ToString & " records"
                 ' Both data sources are cleared before rebinding, so the grid picks up the new
                 ' table and its columns.
@@ -134,7 +127,6 @@ Partial Class frmEditOneSchedule
                 BindingSource1.DataSource = RecurringEmailPro.RecurringEmailProShared.GlobalShared.m_DataTable
                 DataGridData.DataSource = BindingSource1
 
-                Dim xmlStr As String = Path.GetFileNameWithoutExtension(dirName & "\" & currentProjectFolder & ".xml")
                 If File.Exists(dirName & "\" & currentProjectFolder & ".xml") Then
                     File.Delete(dirName & "\" & currentProjectFolder & ".xml")
                     SaveXMLEmailData(dirName & "\" & currentProjectFolder & ".xml", m_DataTable)
@@ -386,6 +378,4 @@ Partial Class frmEditOneSchedule
             End If
         End If
     End Sub
-#End Region
-
 End Class

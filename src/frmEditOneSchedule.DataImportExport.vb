@@ -79,9 +79,7 @@ Partial Friend Class frmEditOneSchedule
 					process = False
 					' l records the last step reached and is shown in the error message.
 					l = 6
-					process = False
 					For i = myRecipients.Count To 1 Step -1
-						l = 8
 						l = 10
 						If myRecipients.Item(i).AddressEntry Is Nothing OrElse myRecipients.Item(i).AddressEntry.Members Is Nothing Then
 						Else
@@ -181,14 +179,14 @@ Partial Friend Class frmEditOneSchedule
 			' For any other extension m_DataTable keeps its previous contents, but the rest still
 			' runs.
 			If (Path.GetExtension(m_DataFilePath.ToLower) = ".csv") Or (Path.GetExtension(m_DataFilePath.ToLower) = ".txt") Then
-				m_DataTable = GlobalShared.GetDataTabletFromCSVFile(m_DataFilePath)
+				m_DataTable = GlobalShared.GetDataTableFromCSVFile(m_DataFilePath)
 				ToolStripStatusLabel1.Text = "File CSV Data Loaded"
 			ElseIf (Path.GetExtension(m_DataFilePath.ToLower) = ".xls") Or (Path.GetExtension(m_DataFilePath.ToLower) = ".xlsx") Then
 				Dim strcsvFilePath As String
 				' Excel data is loaded through a temporary CSV, which is deleted once it has been
 				' read.
 				strcsvFilePath = ConvertExcelToCSV(m_DataFilePath)
-				m_DataTable = GlobalShared.GetDataTabletFromCSVFile(strcsvFilePath)
+				m_DataTable = GlobalShared.GetDataTableFromCSVFile(strcsvFilePath)
 				YSUtil_DeleteFile(strcsvFilePath)
 				ToolStripStatusLabel1.Text = "File XLS Data Loaded"
 			End If

@@ -238,13 +238,13 @@ Partial Friend Class frmEditOneSchedule
                     ' xls or xlsx leaves m_DataTable as it was, but the stamp, the dirty flag and
                     ' the binding below still happen.
                     If System.IO.Path.GetExtension(m_DataFilePath.ToLower) = ".csv" Or System.IO.Path.GetExtension(m_DataFilePath.ToLower) = ".txt" Then
-                        m_DataTable = GetDataTabletFromCSVFile(m_DataFilePath)
+                        m_DataTable = GetDataTableFromCSVFile(m_DataFilePath)
                         ToolStripStatusLabel1.Text = "File CSV Data Loaded"
                     ElseIf System.IO.Path.GetExtension(m_DataFilePath.ToLower) = ".xls" Or System.IO.Path.GetExtension(m_DataFilePath.ToLower) = ".xlsx" Then
                         ' Excel data goes through a temporary CSV file, so both file types use one
                         ' parser. The temporary file is deleted once the table is filled.
                         Dim csvFilePath As String = ConvertExcelToCSV(m_DataFilePath)
-                        m_DataTable = GetDataTabletFromCSVFile(csvFilePath)
+                        m_DataTable = GetDataTableFromCSVFile(csvFilePath)
                         Call YSUtil_DeleteFile(csvFilePath)
                         ToolStripStatusLabel1.Text = "File XLS Data Loaded"
                     End If

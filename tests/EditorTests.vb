@@ -143,7 +143,7 @@ Public Class EditorTests
         CType(reopened.BindingSource1.DataSource, DataTable).Rows(0)("Name") = "Smith, Ann"
         Click(reopened.BindingNavigatorSaveItem)
         Assert.Contains("ann@new.example.com", File.ReadAllText(ScheduleFolder("Club") & "Club.xml"))
-        Assert.Equal(New Object() {"Smith, Ann", "ann@new.example.com"}, GlobalShared.GetDataTabletFromCSVFile(ScheduleFolder("Club") & "Club.csv").Rows(0).ItemArray)
+        Assert.Equal(New Object() {"Smith, Ann", "ann@new.example.com"}, GlobalShared.GetDataTableFromCSVFile(ScheduleFolder("Club") & "Club.csv").Rows(0).ItemArray)
         Click(reopened.BindingNavigatorExportDataToCSV, PickFile(AppData & "export.csv"))
         Assert.Equal({"""Name"",""Email""", """Smith, Ann"",""ann@new.example.com"""}, File.ReadAllLines(AppData & "export.csv"))
     End Sub
