@@ -70,10 +70,7 @@ Public Class UC1
         Dim oForm As frmEditOneSchedule
         oForm = New frmEditOneSchedule
 
-        Dim xApp As Outlook.Application
-        xApp = m_engine.olApp
-
-        oForm.olApp = xApp
+        oForm.olApp = m_engine.olApp
         ' Nothing tells the edit form to create a new schedule rather than edit an existing one.
         oForm.ScheduledEmail = Nothing
 
@@ -88,7 +85,6 @@ Public Class UC1
         m_frmEditOneSchedule = oForm
         oForm.Show()
         oForm = Nothing
-        xApp = Nothing
 
         Exit Sub
 ErrHandler:
@@ -133,9 +129,7 @@ ErrHandler:
             Next
             Dim oForm As frmEditOneSchedule
             oForm = New frmEditOneSchedule
-            Dim xApp As Outlook.Application
-            xApp = m_engine.olApp
-            oForm.olApp = xApp
+            oForm.olApp = m_engine.olApp
             oForm.ScheduledEmail = scheduledEmail
             If Not m_frmEditOneSchedule Is Nothing Then
                 m_frmEditOneSchedule.Dispose()
@@ -145,7 +139,6 @@ ErrHandler:
             m_frmEditOneSchedule = oForm
             oForm.Show()
             oForm = Nothing
-            xApp = Nothing
 
         End If
 
@@ -228,12 +221,9 @@ ErrHandler:
     ''' </summary>
     Private Sub UserControl_Show() Handles MyBase.Load
         On Error GoTo ErrHandler
-        Dim parent As Object
-
         m_initializing = True
 
-        parent = Me
-        Call YSUtil_SetTheme(parent)
+        Call YSUtil_SetTheme(Me)
         Call YSUtil_LoadLanguageStrings(m_langStrings, "RecurringEmailPro")
 
         Call LoadHelpText()
@@ -270,7 +260,7 @@ ErrHandler:
         grdScheduledEmail.Rows.Count = 1
         grdScheduledEmail.Rows.Fixed = 1
         ' Uniq Id Column
-        grdScheduledEmail.Cols(0).Caption = YSUtil_GetHelpForControl(m_langStrings, CStr(98))
+        grdScheduledEmail.Cols(0).Caption = YSUtil_GetHelpForControl(m_langStrings, "98")
         grdScheduledEmail.Cols(0).Name = "Unique Id"
         grdScheduledEmail.Cols(0).Visible = True
         grdScheduledEmail.Cols(0).DataType = GetType(Integer)
@@ -286,11 +276,11 @@ ErrHandler:
         grdScheduledEmail.Cols(1).Width = 150
 
         ' Next Occurrence column
-        grdScheduledEmail.Cols(2).Caption = YSUtil_GetHelpForControl(m_langStrings, CStr(99))
+        grdScheduledEmail.Cols(2).Caption = YSUtil_GetHelpForControl(m_langStrings, "99")
         grdScheduledEmail.Cols(2).Name = "Next Occurrence"
         grdScheduledEmail.Cols(2).Visible = True
         grdScheduledEmail.Cols(2).DataType = GetType(String)
-        xWidth = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "NextOccurrenceWidth", CStr(110)))
+        xWidth = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "NextOccurrenceWidth", "110"))
         grdScheduledEmail.Cols(2).Width = xWidth
 
         grdScheduledEmail.ExtendLastCol = True
@@ -315,7 +305,7 @@ ErrHandler:
         Dim interval As Integer
         ' The interval is parsed from the saved text of the interval box, with a default of 5.
         ' Non-numeric text makes CInt fail, and the grid is then left with only its header.
-        interval = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "TimerInterval", CStr(5)))
+        interval = CInt(GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "TimerInterval", "5"))
         scheduledEmails = New CScheduledEmails
         If scheduledEmails.Load() = True Then
             lastLineNumber = 8
@@ -328,8 +318,7 @@ ErrHandler:
                 ' only the last is reformatted. Parsing uses the current culture. The output uses
                 ' a 12-hour clock, so 14:30 shows as 02:30:00 PM.
                 If nextOccurrenceDate <> "Series Ended" AndAlso nextOccurrenceDate <> "" Then
-                    Dim formattedDate As String = DateTime.Parse(nextOccurrenceDate).ToString("MM/dd/yyyy hh:mm:ss tt")
-                    nextOccurrenceDate = formattedDate
+                    nextOccurrenceDate = DateTime.Parse(nextOccurrenceDate).ToString("MM/dd/yyyy hh:mm:ss tt")
                 End If
                 ' The tab-separated parts fill the ID, Name and Next Occurrence columns in that
                 ' order.
@@ -467,7 +456,7 @@ ErrHandler:
         ' sends control to the handler.
         chkTimerEnabled.Checked = CBool(GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "TimerEnabled", "True"))
 
-        txtTimerGranularity.Text = GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "TimerInterval", CStr(5))
+        txtTimerGranularity.Text = GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "TimerInterval", "5")
 
         chkDoNotPrompt.Checked = CBool(GetSetting(YSUtil_GetAppTitle(), "RecurringEmailPro", "DoNotPrompt", "False"))
 
@@ -479,15 +468,15 @@ ErrHandler:
             If (AutomaticBackupNeeded(backupFileName, 30)) Then
                 Call WriteToLog("LoadValues", "Automatic backup needed")
                 Dim result As MsgBoxResult
-                ' Style 4 is Yes/No. The 30-day check matches the text of the backup checkbox.
-                result = MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(101)), 4, _
-                        "Schedule Recurring Email Pro " & YSUtil_GetHelpForControl(m_langStrings, CStr(102)))
+                ' The 30-day check matches the text of the backup checkbox.
+                result = MsgBox(YSUtil_GetHelpForControl(m_langStrings, "101"), MsgBoxStyle.YesNo, _
+                        "Schedule Recurring Email Pro " & YSUtil_GetHelpForControl(m_langStrings, "102"))
                 If result = MsgBoxResult.Yes Then
                     If BackupToZipFile(backupFileName) = True Then
-                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(103)) & backupFileName, , _
+                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, "103") & backupFileName, , _
                                 "Schedule Recurring Email Pro")
                     Else
-                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(104)) & backupFileName, , _
+                        MsgBox(YSUtil_GetHelpForControl(m_langStrings, "104") & backupFileName, , _
                                 "Schedule Recurring Email Pro")
                     End If
                 End If
@@ -619,18 +608,18 @@ ErrHandler:
         ' An existing backup is overwritten only if the user answers Yes.
         If My.Computer.FileSystem.FileExists(backupFileName) Then
             Dim result As MsgBoxResult
-            result = MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(105)), 4, _
-                            "Schedule Recurring Email Pro " & YSUtil_GetHelpForControl(m_langStrings, CStr(102)))
+            result = MsgBox(YSUtil_GetHelpForControl(m_langStrings, "105"), MsgBoxStyle.YesNo, _
+                            "Schedule Recurring Email Pro " & YSUtil_GetHelpForControl(m_langStrings, "102"))
             If result = MsgBoxResult.No Then
                 Exit Sub
             End If
         End If
 
         If BackupToZipFile(backupFileName) = True Then
-            MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(106)) & backupFileName, , _
+            MsgBox(YSUtil_GetHelpForControl(m_langStrings, "106") & backupFileName, , _
                     "Schedule Recurring Email Pro")
         Else
-            MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(104)) & backupFileName, , _
+            MsgBox(YSUtil_GetHelpForControl(m_langStrings, "104") & backupFileName, , _
                     "Schedule Recurring Email Pro")
         End If
         Exit Sub
@@ -759,9 +748,9 @@ ErrHandler:
 
         myFileDialog.Multiselect = False
         myFileDialog.FileName = "ScheduledEmailsProBackup.zip"
-        myFileDialog.Filter = YSUtil_GetHelpForControl(m_langStrings, CStr(96))
+        myFileDialog.Filter = YSUtil_GetHelpForControl(m_langStrings, "96")
         myFileDialog.InitialDirectory = YSUtil_GetAppDataFolder(False)
-        myFileDialog.Title = YSUtil_GetHelpForControl(m_langStrings, CStr(107))
+        myFileDialog.Title = YSUtil_GetHelpForControl(m_langStrings, "107")
         If myFileDialog.ShowDialog() = DialogResult.OK Then
 
             Dim appDataFolder As String
@@ -855,7 +844,7 @@ ErrHandler:
                 End If
             End If
             ' Finally tell the user
-            MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(108)) & zipFileName, , _
+            MsgBox(YSUtil_GetHelpForControl(m_langStrings, "108") & zipFileName, , _
                     "Schedule Recurring Email Pro")
 
             myFileDialog = Nothing
@@ -1017,23 +1006,23 @@ ErrHandler:
     ''' </summary>
     Private Sub SetControlsWithLocalStrings()
 
-        cmdEmailEdit.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(1))
-        cmdEmailDelete.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(3))
-        cmdEmailAdd.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(5))
-        vsIndexTab1.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(21))
-        C1DockingTabPage2.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(116))
-        cmdTestButton.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(117))
-        grpTimerControl.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(118))
-        grpBackupAndRestore.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(119))
-        chkTimerEnabled.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(121))
-        lblTimerGranularity.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(122))
-        lblTimerGranularityUnits.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(123))
-        lblInstructionsBackup.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(124))
-        btnBackup.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(125))
-        lblInstructionsRestore.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(126))
-        btnRestore.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(127))
-        chkDoNotPrompt.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(179))
-        lblSendLateEmail.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(180))
+        cmdEmailEdit.Text = YSUtil_GetHelpForControl(m_langStrings, "1")
+        cmdEmailDelete.Text = YSUtil_GetHelpForControl(m_langStrings, "3")
+        cmdEmailAdd.Text = YSUtil_GetHelpForControl(m_langStrings, "5")
+        vsIndexTab1.Text = YSUtil_GetHelpForControl(m_langStrings, "21")
+        C1DockingTabPage2.Text = YSUtil_GetHelpForControl(m_langStrings, "116")
+        cmdTestButton.Text = YSUtil_GetHelpForControl(m_langStrings, "117")
+        grpTimerControl.Text = YSUtil_GetHelpForControl(m_langStrings, "118")
+        grpBackupAndRestore.Text = YSUtil_GetHelpForControl(m_langStrings, "119")
+        chkTimerEnabled.Text = YSUtil_GetHelpForControl(m_langStrings, "121")
+        lblTimerGranularity.Text = YSUtil_GetHelpForControl(m_langStrings, "122")
+        lblTimerGranularityUnits.Text = YSUtil_GetHelpForControl(m_langStrings, "123")
+        lblInstructionsBackup.Text = YSUtil_GetHelpForControl(m_langStrings, "124")
+        btnBackup.Text = YSUtil_GetHelpForControl(m_langStrings, "125")
+        lblInstructionsRestore.Text = YSUtil_GetHelpForControl(m_langStrings, "126")
+        btnRestore.Text = YSUtil_GetHelpForControl(m_langStrings, "127")
+        chkDoNotPrompt.Text = YSUtil_GetHelpForControl(m_langStrings, "179")
+        lblSendLateEmail.Text = YSUtil_GetHelpForControl(m_langStrings, "180")
     End Sub
 
     ''' <summary>
@@ -1043,10 +1032,10 @@ ErrHandler:
     Private Sub LoadHelpText()
         ' The keys in m_helpTexts are the control names.
         m_helpTexts = New Dictionary(Of String, String)
-        m_helpTexts.Add(cmdEmailEdit.Name, YSUtil_GetHelpForControl(m_langStrings, CStr(0)))
-        m_helpTexts.Add(cmdEmailDelete.Name, YSUtil_GetHelpForControl(m_langStrings, CStr(2)))
-        m_helpTexts.Add(cmdEmailAdd.Name, YSUtil_GetHelpForControl(m_langStrings, CStr(4)))
-        m_helpTexts.Add(grdScheduledEmail.Name, YSUtil_GetHelpForControl(m_langStrings, CStr(6)))
+        m_helpTexts.Add(cmdEmailEdit.Name, YSUtil_GetHelpForControl(m_langStrings, "0"))
+        m_helpTexts.Add(cmdEmailDelete.Name, YSUtil_GetHelpForControl(m_langStrings, "2"))
+        m_helpTexts.Add(cmdEmailAdd.Name, YSUtil_GetHelpForControl(m_langStrings, "4"))
+        m_helpTexts.Add(grdScheduledEmail.Name, YSUtil_GetHelpForControl(m_langStrings, "6"))
     End Sub
 
 

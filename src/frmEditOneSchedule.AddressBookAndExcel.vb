@@ -43,8 +43,6 @@ Partial Friend Class frmEditOneSchedule
             lbAttachments.Items.Remove(objChkItem)
         Next
 
-        'delete all files from the file list
-        m_sreFileList = Nothing
         ' The file list is rebuilt from the remaining list box items, so both keep the same
         ' entries in the same order.
         m_sreFileList = New System.Collections.ObjectModel.Collection(Of String)
@@ -365,8 +363,7 @@ Partial Friend Class frmEditOneSchedule
     Public Function ProperCase(ByVal sInput As String) As String
         ' Lowering the case first matters because ToTitleCase leaves all-capital words unchanged.
         ' For example, "JOHN" becomes "John". The result follows the current thread culture.
-        Dim s As String = Threading.Thread.CurrentThread.CurrentCulture.TextInfo.ToTitleCase(sInput.ToLower())
-        Return s
+        Return Threading.Thread.CurrentThread.CurrentCulture.TextInfo.ToTitleCase(sInput.ToLower())
     End Function
 
     Private Sub cmdChooseCSVFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChooseCSVFile.Click
@@ -453,7 +450,7 @@ iResponseErr:
             excelApp = Nothing
 
         Catch ex As Exception
-            YSUtil_MsgBox("Error occurred.  LastLineNumber: " & iLastLine & ";  Reason: " & ex.Message, CType(0, MsgBoxResult), "RecurringEmailPro.ConvertExcelToCSV")
+            YSUtil_MsgBox("Error occurred.  LastLineNumber: " & iLastLine & ";  Reason: " & ex.Message, MsgBoxStyle.OkOnly, "RecurringEmailPro.ConvertExcelToCSV")
             If excelApp IsNot Nothing Then excelApp.Quit()
             YSUtil_DestroyComObject(excelWorkBook)
             YSUtil_DestroyComObject(excelApp)

@@ -13,7 +13,6 @@ Partial Friend Class frmEditOneSchedule
         Dim lastLineNumber As Integer = 2
         Dim objTempItem As Object
         Dim subject As String = ""
-        Dim sendUsingAccount As String
         Dim result As System.Windows.Forms.DialogResult
 
         Dim appSetting As String
@@ -78,8 +77,7 @@ Partial Friend Class frmEditOneSchedule
         m_subject = subject
         ' A template without a send account stores an empty string rather than Nothing.
         If objTempItem.SendUsingAccount Is Nothing = False Then
-            sendUsingAccount = objTempItem.SendUsingAccount.SmtpAddress
-            m_sendUsingAccount = sendUsingAccount
+            m_sendUsingAccount = objTempItem.SendUsingAccount.SmtpAddress
         Else
             m_sendUsingAccount = String.Empty
         End If

@@ -27,7 +27,7 @@ Partial Class frmEditOneSchedule
 
             ' Import is refused while lblEditing is empty. The help text is shown instead.
             If lblEditing.Text = "" Then
-                strMsg = YSUtil_GetHelpForControl(m_langStrings, CStr(76))
+                strMsg = YSUtil_GetHelpForControl(m_langStrings, "76")
                 MsgBox(strMsg, MsgBoxStyle.OkOnly, "Schedule Recurring Email Pro")
                 Exit Sub
             End If
@@ -139,7 +139,7 @@ Partial Class frmEditOneSchedule
                 SetDirty()
             End If
         Catch ex As System.Exception
-            strMsg = "Error occurred." & "  " & "Reason: " & ex.Message
+            strMsg = "Error occurred.  Reason: " & ex.Message
             YSUtil_MsgBox(strMsg, MsgBoxResult.Ok, "RecurringEmailPro.ImportContacts")
         End Try
     End Sub
@@ -206,7 +206,7 @@ Partial Class frmEditOneSchedule
             Next
             ToolStripStatusLabel1.Text = "File Data Saved"
         Catch ex As Exception
-            Dim strMsg As String = "Error occurred." & "  " & "Reason: " & ex.Message
+            Dim strMsg As String = "Error occurred.  Reason: " & ex.Message
             YSUtil_MsgBox(strMsg, MsgBoxResult.Ok, "RecurringEmailPro.BindingNavigatorSaveItem_Click")
         End Try
 
@@ -293,8 +293,8 @@ Partial Class frmEditOneSchedule
             End Using
         Catch ex As Exception
             Dim strMsg As String
-            strMsg = "Error occurred." & "  " & "LastLineNumber: " & lastNumber & ";" & "  " & "Reason: " & ex.Message
-            YSUtil_MsgBox(strMsg, 0, "RecurringEmailPro.SaveDataGridToXLS")
+            strMsg = "Error occurred.  LastLineNumber: " & lastNumber & ";  Reason: " & ex.Message
+            YSUtil_MsgBox(strMsg, MsgBoxStyle.OkOnly, "RecurringEmailPro.SaveDataGridToXLS")
         End Try
 
         ' This block runs even if writing the temporary CSV failed above.
@@ -348,9 +348,9 @@ Partial Class frmEditOneSchedule
 
         Catch ex As Exception
             Dim strMsg As String
-            strMsg = "Error occurred." & "  " & "LastLineNumber: " & lastNumber & ";" & "  " & "Reason: " & ex.Message
+            strMsg = "Error occurred.  LastLineNumber: " & lastNumber & ";  Reason: " & ex.Message
 
-            YSUtil_MsgBox(strMsg, 0, "RecurringEmailPro.SaveDataGridToXLS")
+            YSUtil_MsgBox(strMsg, MsgBoxStyle.OkOnly, "RecurringEmailPro.SaveDataGridToXLS")
             If excel IsNot Nothing Then excel.Quit()
             YSUtil_DestroyComObject(workbook)
             YSUtil_DestroyComObject(excel)

@@ -233,7 +233,7 @@ Partial Friend Class frmEditOneSchedule
 			LastLineNumber = 12
 			Return fullPathName
 LogError:
-			YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(LastLineNumber) & ";  Reason: " & Err.Description, 0, "RecurringEmailPro.GetUniqueFileName")
+			YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(LastLineNumber) & ";  Reason: " & Err.Description, MsgBoxStyle.OkOnly, "RecurringEmailPro.GetUniqueFileName")
 		End Function
 
 		Private Sub cmdDataSaveFolder_Click(sender As Object, e As EventArgs) Handles cmdDataSaveFolder.Click
@@ -250,7 +250,7 @@ LogError:
 			End If
 			Exit Sub
 LogError:
-			YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, 0, "RecurringEmailPro.cmdDataSaveFolder_Click")
+			YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, MsgBoxStyle.OkOnly, "RecurringEmailPro.cmdDataSaveFolder_Click")
 			Exit Sub
 		End Sub
 

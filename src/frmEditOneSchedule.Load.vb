@@ -126,7 +126,7 @@ Partial Friend Class frmEditOneSchedule
                     TabInterval.SelectedIndex = 0
                     ' Type 1 means weekdays only and type 0 means every N days. Any other value
                     ' leaves the defaults set above.
-                    If recurrInfo.DailyRegenType = 1 Then
+                    If recurrInfo.DailyRegenType = RecurrenceGenerator.DailyRegenType.EveryWeekDay Then
                         optDailyWeekday.Checked = True
                     ElseIf recurrInfo.DailyRegenType = 0 Then
                         optDailyDay.Checked = True
@@ -202,7 +202,7 @@ Partial Friend Class frmEditOneSchedule
                             Call WriteToLog("frmEditOneSchedule.Load", "Warning: randomDateValues is Nothing!")
                             randomDateValues = New List(Of DateTime)
                         End If
-                        Call WriteToLog("frmEditOneSchedule.Load", "Values.Count: " & CType(randomDateValues.Count, String))
+                        Call WriteToLog("frmEditOneSchedule.Load", "Values.Count: " & randomDateValues.Count)
                         ' The loop is 1-based, so the list is read at i - 1. Each date becomes one
                         ' line of short date and short time.
                         For i As Integer = 1 To randomDateValues.Count
@@ -336,7 +336,7 @@ ErrorHandler:
         cboMonthWeekday.Items.Add(YSUtil_GetHelpForControl(m_langStrings, "145"))
         For dayIndex As Integer = 1 To 7
 
-            cboMonthWeekday.Items.Add(CType(WeekdayName(dayIndex, , FirstDayOfWeek.Sunday), String))
+            cboMonthWeekday.Items.Add(WeekdayName(dayIndex, , FirstDayOfWeek.Sunday))
             If weekdayNum = dayIndex Then
                 currentWeekday = cboMonthWeekday.Items.Count
             End If
@@ -368,7 +368,7 @@ ErrorHandler:
         For monthIndex As Integer = 1 To 12
             ' MonthName returns the name in the current culture, so the item text depends on the
             ' regional settings.
-            cboYearDateMonth.Items.Add(CType(MonthName(monthIndex), String))
+            cboYearDateMonth.Items.Add(MonthName(monthIndex))
             If monthIndex = theMonth Then
                 currentMonth = monthIndex
             End If
@@ -400,7 +400,7 @@ ErrorHandler:
         cboYearWeekday.Items.Add(YSUtil_GetHelpForControl(m_langStrings, "145"))
         For dayIndex As Integer = 1 To 7
 
-            cboYearWeekday.Items.Add(CType(WeekdayName(dayIndex, , FirstDayOfWeek.Sunday), String))
+            cboYearWeekday.Items.Add(WeekdayName(dayIndex, , FirstDayOfWeek.Sunday))
             If weekdayNum = dayIndex Then
                 currentWeekday = cboYearWeekday.Items.Count
             End If
@@ -415,7 +415,7 @@ ErrorHandler:
 
         cboYearDayMonth.Items.Clear()
         For monthIndex As Integer = 1 To 12
-            cboYearDayMonth.Items.Add(CType(MonthName(monthIndex), String))
+            cboYearDayMonth.Items.Add(MonthName(monthIndex))
             If monthIndex = theMonth Then
                 currentMonth = monthIndex
             End If
@@ -480,7 +480,7 @@ ErrorHandler:
         PrepareFilename = FileNameAttempt
         Exit Function
 ErrorHandler:
-        YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(LastLineNumber) & "; Reason: " & Err.Description, 0, "RecurringEmailPro.PrepareFilename")
+        YSUtil_MsgBox("Error occurred.  LastLineNumber: " & CStr(LastLineNumber) & "; Reason: " & Err.Description, MsgBoxStyle.OkOnly, "RecurringEmailPro.PrepareFilename")
         Err.Clear()
     End Function
 

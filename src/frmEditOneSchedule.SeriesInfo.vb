@@ -200,7 +200,7 @@ Partial Class frmEditOneSchedule
         Else
 
             ' The message text is looked up by key 146 in the language strings.
-            MsgBox(YSUtil_GetHelpForControl(m_langStrings, CStr(146)), MsgBoxStyle.OkOnly, "Schedule Recurring Email Pro")
+            MsgBox(YSUtil_GetHelpForControl(m_langStrings, "146"), MsgBoxStyle.OkOnly, "Schedule Recurring Email Pro")
             Return ""
         End If
 

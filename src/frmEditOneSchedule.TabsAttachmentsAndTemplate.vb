@@ -288,8 +288,7 @@ ErrHandler:
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
             'further logic assumes a path to the file.  If they just give the file name then use the folder with the executable
-            Dim bUseTempFolder As Boolean = False
-            m_ScheduleFolder = CYSUtil.YSUtil_GetAppDataFolder(bUseTempFolder) & "Schedule Recurring Email Pro\Create Template Temp\"
+            m_ScheduleFolder = CYSUtil.YSUtil_GetAppDataFolder(False) & "Schedule Recurring Email Pro\Create Template Temp\"
 
             If Not My.Computer.FileSystem.DirectoryExists(m_ScheduleFolder) Then
                 'create folder
@@ -372,12 +371,11 @@ ErrHandler:
         '  if you do interfere with this form, you are blocked by Outlook as a popup item can't display until another item has been
         '  dismissed 
         SaveSetting(CYSUtil.YSUtil_GetAppTitle, CYSUtil.YSUtil_GetAppTitle, "YPTemporarilyDisabled", CStr(True))
-        Dim modalDisplay As Boolean = True
         GlobalShared.m_insp = myTemplateEmail.GetInspector
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "RecurringEmailPro", "ShowOutlookContactsButtons", "False")
         ' Display(True) is modal and blocks until the user closes the message window, so the
         ' recipient, subject and account reads below see the user's edits.
-        myTemplateEmail.Display(modalDisplay)
+        myTemplateEmail.Display(True)
         Me.Activate()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
@@ -395,8 +393,7 @@ ErrHandler:
                 myResponse = MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 134), MsgBoxStyle.OkCancel, "Schedule Recurring Email Pro")
             End If
             If myResponse = MsgBoxResult.Ok Then
-                modalDisplay = True
-                myTemplateEmail.Display(modalDisplay)
+                myTemplateEmail.Display(True)
                 Me.Activate()
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 blnResolved = myTemplateEmail.Recipients.ResolveAll()
@@ -413,9 +410,8 @@ ErrHandler:
         m_subject = tempString
         ' No SendUsingAccount means Outlook's default account, stored as an empty string.
         If myTemplateEmail.SendUsingAccount IsNot Nothing Then
-            Dim tempValue As String = myTemplateEmail.SendUsingAccount.SmtpAddress
-            m_sendUsingAccount = tempValue
-            GlobalShared.WriteToLog("cmdCreateTemplate", "SendFromAccount: " & tempValue)
+            m_sendUsingAccount = myTemplateEmail.SendUsingAccount.SmtpAddress
+            GlobalShared.WriteToLog("cmdCreateTemplate", "SendFromAccount: " & m_sendUsingAccount)
         Else
             m_sendUsingAccount = String.Empty
             GlobalShared.WriteToLog("cmdCreateTemplate", "SendFromAccount: (using default)")
@@ -438,7 +434,7 @@ ErrHandler:
         Exit Sub
 ErrHandler:
         ' The message includes the step number set last before the failure.
-        Call CYSUtil.YSUtil_MsgBox("Error occurred.  LastLineNumber: " & iStep & ";  Reason: " & Err.Description, 0, "RecurringEmailPro.cmdCreateTemplate_Click")
+        Call CYSUtil.YSUtil_MsgBox("Error occurred.  LastLineNumber: " & iStep & ";  Reason: " & Err.Description, MsgBoxStyle.OkOnly, "RecurringEmailPro.cmdCreateTemplate_Click")
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 

@@ -42,11 +42,11 @@ LogError:
     ''' used for Cancel.
     ''' </summary>
     Private Sub SetControlsWithLocalStrings()
-        Me.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(168))
-        Me.GroupBox1.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(169)) 'Restoring Scheduled Emails
-        C1SuperLabel1.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(170))
-        cmdReplace.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(171)) 'Replace
-        cmdAppend.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(172)) 'Append
-        cmdCancel.Text = YSUtil_GetHelpForControl(m_langStrings, CStr(67)) 'Cancel
+        Me.Text = YSUtil_GetHelpForControl(m_langStrings, "168")
+        Me.GroupBox1.Text = YSUtil_GetHelpForControl(m_langStrings, "169") 'Restoring Scheduled Emails
+        C1SuperLabel1.Text = YSUtil_GetHelpForControl(m_langStrings, "170")
+        cmdReplace.Text = YSUtil_GetHelpForControl(m_langStrings, "171") 'Replace
+        cmdAppend.Text = YSUtil_GetHelpForControl(m_langStrings, "172") 'Append
+        cmdCancel.Text = YSUtil_GetHelpForControl(m_langStrings, "67") 'Cancel
     End Sub
 End Class
