@@ -15,7 +15,7 @@ Partial Friend Class frmEditOneSchedule
         Dim subject As String = ""
         Dim result As System.Windows.Forms.DialogResult
 
-        Dim appSetting As String
+        Dim tempFolder As String
         OpenFileDialog1.Multiselect = False
         OpenFileDialog1.InitialDirectory = YSUtil_GetAppDataFolder(False)
         OpenFileDialog1.FileName = ""
@@ -46,14 +46,14 @@ Partial Friend Class frmEditOneSchedule
         ' The temp folder is emptied and recreated on each pick, so it holds only the latest
         ' template copy. m_ScheduleFolder points here until OK moves the files to the data
         ' directory.
-        appSetting = YSUtil_GetAppDataFolder(False) & "Schedule Recurring Email Pro\Create Template Temp\"
-        m_ScheduleFolder = appSetting
-        If My.Computer.FileSystem.DirectoryExists(appSetting) = False Then
-            YSUtil_MakeFullPath(appSetting)
+        tempFolder = YSUtil_GetAppDataFolder(False) & "Schedule Recurring Email Pro\Create Template Temp\"
+        m_ScheduleFolder = tempFolder
+        If My.Computer.FileSystem.DirectoryExists(tempFolder) = False Then
+            YSUtil_MakeFullPath(tempFolder)
         Else
-            YSUtil_RecursiveDeleteFolder(appSetting, True)
-            System.IO.Directory.Delete(appSetting)
-            YSUtil_MakeFullPath(appSetting)
+            YSUtil_RecursiveDeleteFolder(tempFolder, True)
+            System.IO.Directory.Delete(tempFolder)
+            YSUtil_MakeFullPath(tempFolder)
         End If
 
         relativePathName = "Create Template Temp.msg"
@@ -64,9 +64,9 @@ Partial Friend Class frmEditOneSchedule
         objTempItem = m_olApp.CreateItemFromTemplate(fullPathName)
 
         lastLineNumber = 22
-        objTempItem.SaveAs(appSetting & relativePathName, Outlook.OlSaveAsType.olMSGUnicode)
+        objTempItem.SaveAs(tempFolder & relativePathName, Outlook.OlSaveAsType.olMSGUnicode)
 
-        m_templateFilePath = appSetting & relativePathName
+        m_templateFilePath = tempFolder & relativePathName
 
 
         lastLineNumber = 28
