@@ -578,10 +578,10 @@ iResponseErr:
         strEmailTo = StripQuotes(strEmailTo)
         ' Carriage returns, line feeds, tabs and spaces are all removed, including any inside the
         ' address.
-        strEmailTo = strEmailTo.Replace(Chr(13), "")
-        strEmailTo = strEmailTo.Replace(Chr(10), "")
-        strEmailTo = strEmailTo.Replace(Chr(9), "")
-        strEmailTo = strEmailTo.Replace(Chr(32), "")
+        strEmailTo = strEmailTo.Replace(vbCr, "")
+        strEmailTo = strEmailTo.Replace(vbLf, "")
+        strEmailTo = strEmailTo.Replace(vbTab, "")
+        strEmailTo = strEmailTo.Replace(" ", "")
         Dim iAscChar As Integer = If(strEmailTo = "", 0, Asc(Strings.Right(strEmailTo, 1)))
         If iAscChar >= 128 Then 'get rid of copyright/trademark symbols
             strEmailTo = Strings.Left(strEmailTo, Len(strEmailTo) - 1)

@@ -127,7 +127,7 @@ Partial Friend Class frmEditOneSchedule
     Private Sub frmEditOneSchedule_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
 
         Dim KeyAscii As Short = CShort(Asc(eventArgs.KeyChar))
-        If KeyAscii = 27 Then
+        If KeyAscii = Keys.Escape Then
             cmdCancel_Click(cmdCancel, New System.EventArgs())
         End If
         ' The character is written back unchanged. Only a code of 0 is marked handled; every other
